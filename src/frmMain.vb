@@ -1,0 +1,199 @@
+Imports VB = Microsoft.VisualBasic
+Imports System.IO
+Imports Microsoft.Win32
+Imports System.Management
+Imports System.ServiceProcess
+Imports System.Data.SqlClient
+Imports System.Security.Permissions
+Imports System.Security.Cryptography
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Private currentVersionWindows As VersionWindow
+    Dim _Info As InformationClass
+    Public is64BitOperatingSystem As Boolean
+
+    Friend WithEvents rdSQL2014 As System.Windows.Forms.RadioButton
+
+#Region "Ground"
+    ''' <summary>
+    ''' Checks only the fields of the tab that is selected and returns False at the first failed
+    ''' check, after moving focus there where a control is given. Tabs without a case pass.
+    ''' </summary>
+    Private Function ValidateData() As Boolean
+        If _Info.OSMachineName.ToUpper = _Info.OSUserName.ToUpper Then
+            Dim msg = "- Hiện tại Tên máy tính là: " & _Info.OSMachineName.ToUpper & vbCrLf & "- Trùng với Tên đăng nhập là: " & _Info.OSUserName.ToUpper & vbCrLf & "- Bạn cần đổi lại Tên máy tính. Sau đó Khởi động lại máy tính rồi thử lại" & vbCrLf & "- Bấm Yes để đổi lại tên máy tính và khởi động lại máy và thực hiện lại." & vbCrLf & "- Bấm No để bỏ qua cảnh báo và tiếp tục thực hiện."
+            If MsgBox(msg, MsgBoxStyle.YesNo, Me.Text) = MsgBoxResult.Yes Then
+                Me.Close()
+            End If
+        End If
+        ' Tab 0 is the database server, 1 the studio, 2 the .NET runtime and 3 a chosen program.
+        Select Case tabMain.SelectedIndex
+            Case 0
+                If (lstProduct.SelectedItem = String.Empty) Then
+                    CommonFunction.ShowExclamation("Bạn cần chọn 1 phần mềm.")
+                    lstProduct.Focus()
+                    Return False
+                End If
+
+                If rdMSDE.Checked = False AndAlso rdSQL2000.Checked = False AndAlso rdSQL2005.Checked = False AndAlso rdSQL2008.Checked = False AndAlso rdSQL2014.Checked = False Then
+                    CommonFunction.ShowExclamation("Bạn cần chọn 1 version SQL.")
+                    Return False
+                End If
+
+                If cboInstanceName.Text = String.Empty Then
+                    CommonFunction.ShowExclamation("Bạn cần nhập InstanceName.")
+                    cboInstanceName.Focus()
+                    Return False
+                End If
+
+                If cboInstanceName.Text.Contains(" ") = True Then
+                    CommonFunction.ShowExclamation("InstanceName không được chứa khoảng trắng.")
+                    cboInstanceName.Focus()
+                    Return False
+                End If
+
+                ' Names already registered in the registry or used by an instance service are
+                ' refused.
+                If CheckInstanceNameExist(cboInstanceName.Text) Then
+                    CommonFunction.ShowExclamation("InstanceName này đã tồn tại.")
+                    cboInstanceName.Focus()
+                    Return False
+                End If
+
+            Case 1
+                If rdStudio2005.Checked = False AndAlso rdStudio2008.Checked = False Then
+                    CommonFunction.ShowExclamation("Bạn cần chọn phiên bản Studio.")
+                    cboInstanceName.Focus()
+                    Return False
+                End If
+            Case 2
+                If cboDotnet.Text = String.Empty Then
+                    CommonFunction.ShowExclamation("Bạn cần chọn phiên bản Dotnet.")
+                    cboDotnet.Focus()
+                    Return False
+                End If
+            Case 3
+                If txtProgramFile.Text = String.Empty Then
+                    CommonFunction.ShowExclamation("Bạn cần chọn file để chạy.")
+                    Return False
+                End If
+
+                If File.Exists(txtProgramFile.Text) = False Then
+                    CommonFunction.ShowExclamation("File không tồn tại.")
+                    Return False
+                End If
+
+        End Select
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A name counts as taken when it is a value name under the SQL Server "Instance Names\SQL"
+    ''' key. The service name is checked as well.
+    ''' </summary>
+    Private Function CheckInstanceNameExist(ByVal strInstanceName As String) As Boolean
+        Dim regKey As RegistryKey
+
+        ' On a 64-bit system the Wow6432Node path is read, which is where 32-bit instances are
+        ' registered.
+        If is64BitOperatingSystem Then
+            regKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\Microsoft\Microsoft SQL Server\Instance Names\SQL", True)
+        Else
+            regKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Microsoft SQL Server\Instance Names\SQL", True)
+        End If
+
+
+        ' If the key is missing, no instance is registered there, so only the service check
+        ' decides.
+        If regKey IsNot Nothing Then
+            Dim arrSubKey As String() = regKey.GetValueNames()
+            Dim strSubKey As String
+
+            For Each strSubKey In arrSubKey
+                If strSubKey = strInstanceName Then
+                    Return True
+                End If
+            Next
+        End If
+
+        ' Named instances run as a service called MSSQL$ followed by the instance name.
+        If CommonFunction.CheckServicesStart("MSSQL$" & cboInstanceName.Text) Then
+            Return True
+        End If
+        Return False
+    End Function
+
+    Private Sub DownloadAsync(ByVal strLink As String, ByVal strFileName As String)
+        ProgressBar.Visible = True
+        lblRunning.Visible = True
+        DownloadFileAsync(strLink, strFileName)
+    End Sub
+
+    Private Sub InstallDotnet()
+        Try
+            Dim check_SetupPrerequisites = SetupPrerequisites()
+            If check_SetupPrerequisites Then
+                Dim strDotnetFile = txtDotnetFile.Text
+                ' For Dotnet 3.5 on any Windows version other than Other, the bundled setup.bat is
+                ' run in place of the chosen file.
+                If cboDotnet.Text = "Dotnet 3.5" AndAlso currentVersionWindows <> VersionWindow.Other Then
+                    strDotnetFile = Environment.CurrentDirectory & "\DRAMEVIA Installer\setup.bat"
+                End If
+
+                If chkDotnetRunWithSystem.Checked Then
+                    ' PsExec with -s -i runs the installer as the SYSTEM account on the
+                    ' interactive desktop. The installer gets the /passive and /norestart
+                    ' switches.
+                    Dim proc As Process = System.Diagnostics.Process.Start(Environment.CurrentDirectory & "\DRAMEVIA Installer\PsExec.exe", " -s -i """ & strDotnetFile & """  /passive /norestart")
+                    ' Blocks until the installer exits, so the success message only appears
+                    ' afterwards.
+                    proc.WaitForExit()
+                Else
+                    Dim proc As Process = System.Diagnostics.Process.Start(strDotnetFile, "/passive /norestart")
+                    proc.WaitForExit()
+                End If
+
+                lblRunning.Visible = False
+                CommonFunction.ShowInfomation("Cài đặt thành công.")
+            End If
+        Catch ex As Exception
+            ' Start failures, such as a missing file, are shown as a message instead of ending the
+            ' program.
+            CommonFunction.ShowExclamation(ex.Message)
+        End Try
+    End Sub
+
+    Private Function PasswordGenerator() As String
+        ' define the set of possible characters that will be used in the password
+        Dim sPossibleChars = "ABCDEFGHIJKLMNOPQRSTUVWXYZ" & _
+                              "0123456789" & _
+                              "abcdefghijklmnopqrstuvwxyz" & _
+                              "+_)(*&^%$#@!-={}][':;?><,./\|"
+
+        ' 26 + 10 + 26 + 29 symbols give 91 characters.
+        Dim iMaxChars As Integer = sPossibleChars.Length
+        ' The upper bound is 11, so the array holds 12 characters.
+        Dim sPassword(11) As Char
+
+        ' randomly select 12 characters for the password
+        Dim ciphar As Integer
+        Dim rgen As RandomNumberGenerator = RandomNumberGenerator.Create()
+        Dim randomBytes(3) As Byte
+        For i As Integer = 0 To 11
+            rgen.GetBytes(randomBytes)
+            ' Four random bytes become an unsigned integer, which is reduced to an index from 0 to
+            ' 90. For example, 100 Mod 91 = 9 selects "J".
+            ciphar = CInt(BitConverter.ToUInt32(randomBytes, 0) Mod CUInt(iMaxChars))
+            sPassword(i) = sPossibleChars(ciphar)
+        Next
+
+        Return New String(sPassword)
+    End Function
+
+#End Region
+
+
+
+End Class
