@@ -58,4 +58,7 @@ Partial Class frmMain
     Friend WithEvents rd2K8SP1 As System.Windows.Forms.RadioButton
     Friend WithEvents rd2K8SP3 As System.Windows.Forms.RadioButton
     Friend WithEvents btnSysteminfo As System.Windows.Forms.Button
+    Friend WithEvents btnSQLConfig As System.Windows.Forms.Button
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
 End Class

@@ -210,7 +210,7 @@ Partial Public Class frmMain
         Me.Close()
     End Sub
 
-    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.Text = Me.Text & " " & System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString()
 
@@ -231,7 +231,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub frmMain_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Try
             Dim clsUpdate As New LiveUpdate()
             With clsUpdate
@@ -540,7 +540,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub frmMain_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmMain_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.HelpButtonClicked
         ShowAbout()
         e.Cancel = True
     End Sub
@@ -552,7 +552,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Try
             If e.KeyCode = Windows.Forms.Keys.F1 Then
                 ShowAbout()

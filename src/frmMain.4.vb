@@ -480,7 +480,7 @@ Partial Public Class frmMain
     Private Sub btnSysteminfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSysteminfo.Click
         frmSystem.Show()
     End Sub
-    Private Sub btnSQLConfig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSQLConfig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSQLConfig.Click
         frmSQLConfig.Show()
     End Sub
 
@@ -488,7 +488,7 @@ Partial Public Class frmMain
     ''' This is the only place shown that sets eSQLVersion. If neither architecture is checked, the
     ''' previous strFileDownloaded is shown.
     ''' </summary>
-    Private Sub rdSQL2014_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rdSQL2014_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdSQL2014.CheckedChanged
         If rdSQL2014.Checked Then
             eSQLVersion = SQLVersion.SQL2014
             If rdSQL1x86.Checked Then

@@ -16,6 +16,98 @@ Partial Public Class frmMain
 
     Friend WithEvents rdSQL2014 As System.Windows.Forms.RadioButton
 
+    Private Declare Function IsWow64Process Lib "kernel32" (ByVal hProcess As IntPtr, ByRef wow64Process As Boolean) As Boolean
+
+    Dim isThreadRunning As Boolean
+    Dim eDownload As DownloadEnum
+    Dim lstInstanceName As New List(Of String)
+    Dim strMSDEFileName As String = "MSDE.zip"
+    Dim strSQL2000FileName As String = "SQLServer2000.zip"
+    Dim strPsExecLink, strMSDELink, strSQL2000Link As String
+    Dim strSQL2005SP2Link, strSQL2005SP3Link, strSQL2005SP4Link As String
+    Dim strSQL2008x64RTMLink, strSQL2008x64SP1Link, strSQL2008x64SP2Link As String
+    Dim strSQL2008x86RTMLink, strSQL2008x86SP1Link, strSQL2008x86SP2Link As String
+    Dim strSQL2014SP2x64Link, strSQL2014SP2x86Link As String
+    Dim strStudio2005x64Link, strStudio2005x86Link, strStudio2008x64Link, strStudio2008x86Link As String
+
+    Public Sub New()
+        _Info = New InformationClass
+        is64BitOperatingSystem = IntPtr.Size = 8 OrElse InternalCheckIsWow64()
+        InitializeComponent()
+
+        ' Every installer is downloaded from the update server under its own file name.
+        strSQL2014x86FileName = "SQLEXPR_x86_ENU.exe"
+        strSQL2014x64FileName = "SQLEXPR_x64_ENU.exe"
+        strSQL2008RTMx86FileName = "SQL2008RTMx86.exe"
+        strSQL2008RTMx64FileName = "SQL2008RTMx64.exe"
+        strSQL2008SP1x86FileName = "SQL2008SP1x86.exe"
+        strSQL2008SP1x64FileName = "SQL2008SP1x64.exe"
+        strSQL2008SP2x86FileName = "SQL2008SP2x86.exe"
+        strSQL2008SP2x64FileName = "SQL2008SP2x64.exe"
+        strSQL2005SP2FileName = "SQL2005SP2.exe"
+        strSQL2005SP3FileName = "SQL2005SP3.exe"
+        strSQL2005SP4FileName = "SQL2005SP4.exe"
+        strStudio2008x86FileName = "Studio2008x86.exe"
+        strStudio2008x64FileName = "Studio2008x64.exe"
+        strStudio2005x86FileName = "Studio2005x86.exe"
+        strStudio2005x64FileName = "Studio2005x64.exe"
+
+        strPsExecLink = strUrlUpdate & "/PsExec.exe"
+        strMSDELink = strUrlUpdate & "/" & strMSDEFileName
+        strSQL2000Link = strUrlUpdate & "/" & strSQL2000FileName
+        strSQL2005SP2Link = strUrlUpdate & "/" & strSQL2005SP2FileName
+        strSQL2005SP3Link = strUrlUpdate & "/" & strSQL2005SP3FileName
+        strSQL2005SP4Link = strUrlUpdate & "/" & strSQL2005SP4FileName
+        strSQL2008x64RTMLink = strUrlUpdate & "/" & strSQL2008RTMx64FileName
+        strSQL2008x64SP1Link = strUrlUpdate & "/" & strSQL2008SP1x64FileName
+        strSQL2008x64SP2Link = strUrlUpdate & "/" & strSQL2008SP2x64FileName
+        strSQL2008x86RTMLink = strUrlUpdate & "/" & strSQL2008RTMx86FileName
+        strSQL2008x86SP1Link = strUrlUpdate & "/" & strSQL2008SP1x86FileName
+        strSQL2008x86SP2Link = strUrlUpdate & "/" & strSQL2008SP2x86FileName
+        strSQL2014SP2x64Link = strUrlUpdate & "/" & strSQL2014x64FileName
+        strSQL2014SP2x86Link = strUrlUpdate & "/" & strSQL2014x86FileName
+        strStudio2005x64Link = strUrlUpdate & "/" & strStudio2005x64FileName
+        strStudio2005x86Link = strUrlUpdate & "/" & strStudio2005x86FileName
+        strStudio2008x64Link = strUrlUpdate & "/" & strStudio2008x64FileName
+        strStudio2008x86Link = strUrlUpdate & "/" & strStudio2008x86FileName
+        strDotnet20Link = strUrlUpdate & "/NetFx20SP1_x86.exe"
+        strDotnet35Link = strUrlUpdate & "/dotnetfx35.exe"
+        strDotnet40Link = strUrlUpdate & "/dotNetFx40_Full_x86_x64.exe"
+        strDotnet45Link = strUrlUpdate & "/dotnetfx45_full_x86_x64.exe"
+        strDotnet452Link = strUrlUpdate & "/DP452-KB2901907-x86-x64-AllOS-ENU.exe"
+        strDotnet46Link = strUrlUpdate & "/DP46-KB3045557-x86-x64-AllOS-ENU.exe"
+        strDotnet462Link = strUrlUpdate & "/NDP462-KB3151800-x86-x64-AllOS-ENU.exe"
+        strDotnet47Link = strUrlUpdate & "/NDP47-KB3186497-x86-x64-AllOS-ENU.exe"
+        strDotnet35_8_x86Link = strUrlUpdate & "/Dotnet35_8_x86Link.zip"
+        strDotnet35_8_x64Link = strUrlUpdate & "/Dotnet35_8_x64Link.zip"
+        strDotnet35_81_x86Link = strUrlUpdate & "/Dotnet35_81_x86Link.zip"
+        strDotnet35_81_x64Link = strUrlUpdate & "/Dotnet35_81_x64Link.zip"
+        strDotnet35_10_x86Link = strUrlUpdate & "/Dotnet35_10_x86Link.zip"
+        strDotnet35_10_x64Link = strUrlUpdate & "/Dotnet35_10_x64Link.zip"
+    End Sub
+
+    ''' <summary>
+    ''' PsExec must already be in the "DRAMEVIA Installer" folder when a "Run with SYSTEM account"
+    ''' box is ticked.
+    ''' </summary>
+    Private Function SetupPrerequisites() As Boolean
+        If (chkSQLRunWithSystem.Checked OrElse chkStudioRunWithSystem.Checked OrElse chkDotnetRunWithSystem.Checked) AndAlso Not File.Exists(strUpdateDirectoty & "\PsExec.exe") Then
+            CommonFunction.ShowExclamation("Không tìm thấy file " & strUpdateDirectoty & "\PsExec.exe")
+            Return False
+        End If
+        Return True
+    End Function
+
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        Me.Close()
+    End Sub
+
+    Private Sub lstProduct_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstProduct.SelectedIndexChanged
+        For Each c As Control In New Control() {rdSQL2014, rdSQL2008, rdSQL2005, rdSQL2000, rdMSDE, cboInstanceName, btnBrowse}
+            c.Enabled = True
+        Next
+    End Sub
+
 #Region "Ground"
     ''' <summary>
     ''' Checks only the fields of the tab that is selected and returns False at the first failed

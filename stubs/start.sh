@@ -1,0 +1,8 @@
+#!/bin/bash
+# Starts the stand-ins, then the program from its own folder, with the Windows-program
+# stand-ins first on PATH and MONO_IOMAP=all for the program's backslash paths.
+cd "$(dirname "$0")/.."
+bash stubs/setup.sh || exit 1
+dotnet build -c Release -v q -nologo src/CallaRex.vbproj >/dev/null || exit 1
+export PATH="$PWD/stubs/out/path:$PATH" MONO_IOMAP=all
+cd "src/bin/Release/net48" && exec mono "DRAMEVIA Installer.exe"

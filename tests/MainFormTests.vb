@@ -1,0 +1,66 @@
+Imports Microsoft.Win32
+
+Public Class MainFormTests
+
+    <Fact>
+    Public Sub InstallRefusesIncompleteOrTakenInstanceBeforeAnythingRuns()
+        Const strKey As String = "SOFTWARE\Wow6432Node\Microsoft\Microsoft SQL Server\Instance Names\SQL"
+        Registry.LocalMachine.CreateSubKey(strKey).SetValue("TAKEN", "MSSQL.1")
+        Try
+            Using w As New WorkFolder
+                Dim frm = WorkFolder.OpenMain()
+                Dim steps As New List(Of Action) From {
+                    Sub() frm.lstProduct.SelectedItem = "DRAMEVIA SME.NET 2021",
+                    Sub() frm.rdSQL2014.Checked = True,
+                    Sub() frm.cboInstanceName.Text = "MY SQL",
+                    Sub() frm.cboInstanceName.Text = "TAKEN",
+                    Sub()
+                    End Sub}
+                For Each [step] In steps
+                    frm.btnInstall.PerformClick()
+                    [step]()
+                Next
+                Assert.Equal({"Bạn cần chọn 1 phần mềm.", "Bạn cần chọn 1 version SQL.", "Bạn cần nhập InstanceName.",
+                              "InstanceName không được chứa khoảng trắng.", "InstanceName này đã tồn tại."}, w.Messages)
+                Assert.False(Directory.Exists(Path.Combine(w.Folder, "DRAMEVIA Installer")))
+                Assert.Equal("", w.Log)
+                Assert.True(frm.Visible)
+            End Using
+        Finally
+            Registry.LocalMachine.OpenSubKey(strKey, True).DeleteValue("TAKEN")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingProductEnablesVersionsInstanceNameAndBrowse()
+        Using w As New WorkFolder
+            Dim frm = WorkFolder.OpenMain()
+            Dim controls As Control() = {frm.rdSQL2014, frm.rdSQL2008, frm.rdSQL2005, frm.rdSQL2000, frm.rdMSDE, frm.cboInstanceName, frm.btnBrowse}
+            Assert.All(controls, Sub(c) Assert.False(c.Enabled))
+            frm.lstProduct.SelectedIndex = 0
+            Assert.All(controls, Sub(c) Assert.True(c.Enabled))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CloseButtonClosesMainWindow()
+        Using w As New WorkFolder
+            Dim frm = WorkFolder.OpenMain()
+            frm.btnClose.PerformClick()
+            Assert.True(frm.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SystemInfoShowsThisMachine()
+        Using w As New WorkFolder
+            Dim frm = WorkFolder.OpenMain()
+            frm.btnSysteminfo.PerformClick()
+            WorkFolder.Pump()
+            Dim info = Application.OpenForms.OfType(Of frmSystem).Single()
+            Assert.Contains(Environment.MachineName, info.lblMachineName.Text)
+            Assert.Contains(My.Computer.Info.OSFullName, info.lblOSFullName.Text)
+            Assert.Contains(Environment.UserName, info.lblUserName.Text)
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,73 @@
+Imports System.Reflection
+
+''' <summary>
+''' Each test runs in a fresh working folder, as the program does from its own folder, with its
+''' own stand-in log. The program's modal message boxes are answered and their texts kept.
+''' </summary>
+Public Class WorkFolder
+    Implements IDisposable
+
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "dramevia_" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly oldFolder As String = Environment.CurrentDirectory
+    Private WithEvents boxTimer As New Timer With {.Interval = 100}
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+        Environment.CurrentDirectory = Folder
+        Environment.SetEnvironmentVariable("STANDIN_LOG", Path.Combine(Folder, "standin.log"))
+        boxTimer.Start()
+    End Sub
+
+    Public ReadOnly Property Log As String
+        Get
+            Dim strLog As String = Path.Combine(Folder, "standin.log")
+            Return If(File.Exists(strLog), File.ReadAllText(strLog), "")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The log once it holds the text, as programs the installer doesn't wait for write it late.
+    ''' </summary>
+    Public Function LogWith(ByVal strText As String) As String
+        For i As Integer = 1 To 100
+            If Log.Contains(strText) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return Log
+    End Function
+
+    Public Shared ReadOnly Property UpdateServerFolder As String = Environment.GetEnvironmentVariable("UPDATE_SERVER_DIR")
+
+    ''' <summary>
+    ''' Opens the main window as the start does and lets its Load and Shown run.
+    ''' </summary>
+    Public Shared Function OpenMain() As frmMain
+        Dim frm As New frmMain
+        frm.Show()
+        Pump()
+        Return frm
+    End Function
+
+    Public Shared Sub Pump()
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Next
+    End Sub
+
+    Private Sub boxTimer_Tick(sender As Object, e As EventArgs) Handles boxTimer.Tick
+        For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+            Messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+            box.DialogResult = DialogResult.OK
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        boxTimer.Dispose()
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            frm.Dispose()
+        Next
+        Environment.CurrentDirectory = oldFolder
+    End Sub
+End Class
