@@ -10,7 +10,7 @@ OUT="$STUBS/out"
 mkdir -p "$OUT/www/LiveUpdate" "$OUT/path"
 
 dotnet build -c Release -v q -nologo StandIn/StandIn.vbproj >/dev/null
-# dotnet build -c Release -v q -nologo SqlServer/SqlServer.vbproj >/dev/null
+dotnet build -c Release -v q -nologo SqlServer/SqlServer.vbproj >/dev/null
 STANDIN="$STUBS/StandIn/bin/Release/net48/StandIn.exe"
 
 # The installers, under every file name the program's links point at.
@@ -50,4 +50,8 @@ up() { (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null; }
 if ! up 18080; then
     setsid nohup python3 -m http.server 18080 --bind 127.0.0.1 --directory "$OUT/www" >"$OUT/www.log" 2>&1 &
 fi
-for i in $(seq 50); do up 18080 && break; sleep 0.2; done
+bash "$STUBS/kerberos.sh" 2>/dev/null
+if ! up 14330; then
+    setsid nohup mono "$STUBS/SqlServer/bin/Release/net48/SqlServer.exe" 14330 >"$OUT/sqlserver.log" 2>&1 &
+fi
+for i in $(seq 50); do up 18080 && up 14330 && break; sleep 0.2; done

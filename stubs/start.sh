@@ -4,5 +4,6 @@
 cd "$(dirname "$0")/.."
 bash stubs/setup.sh || exit 1
 dotnet build -c Release -v q -nologo src/CallaRex.vbproj >/dev/null || exit 1
-export PATH="$PWD/stubs/out/path:$PATH" MONO_IOMAP=all
+export PATH="$PWD/stubs/out/path:$PATH" MONO_IOMAP=all \
+    KRB5_CONFIG="$PWD/stubs/out/krb5/krb5.conf" KRB5CCNAME="FILE:$PWD/stubs/out/krb5/ccache"
 cd "src/bin/Release/net48" && exec mono "DRAMEVIA Installer.exe"

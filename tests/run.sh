@@ -6,7 +6,8 @@ dotnet build -c Release -v q -nologo tests/CallaRex.Tests.vbproj || exit 1
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 mkdir -p tests/out
 rm -f tests/out/results.xml
-export PATH="$PWD/stubs/out/path:$PATH" MONO_IOMAP=all UPDATE_SERVER_DIR="$PWD/stubs/out/www"
+export PATH="$PWD/stubs/out/path:$PATH" MONO_IOMAP=all \
+    KRB5_CONFIG="$PWD/stubs/out/krb5/krb5.conf" KRB5CCNAME="FILE:$PWD/stubs/out/krb5/ccache" UPDATE_SERVER_DIR="$PWD/stubs/out/www"
 xvfb-run -a -s "-screen 0 1024x768x24" mono "$RUNNER" tests/bin/Release/net48/CallaRex.Tests.dll \
     -noshadow -parallel none -xml tests/out/results.xml
 rc=$?
