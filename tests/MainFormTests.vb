@@ -32,6 +32,21 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub InstallRefusesMissingChoiceOnStudioDotnetAndProgramTabs()
+        Using w As New WorkFolder
+            Dim frm = WorkFolder.OpenMain()
+            For Each tab As Integer In {1, 2, 3}
+                frm.tabMain.SelectedIndex = tab
+                frm.btnInstall.PerformClick()
+            Next
+            frm.txtProgramFile.Text = Path.Combine(w.Folder, "missing.exe")
+            frm.btnInstall.PerformClick()
+            Assert.Equal({"Bạn cần chọn phiên bản Studio.", "Bạn cần chọn phiên bản Dotnet.", "Bạn cần chọn file để chạy.", "File không tồn tại."}, w.Messages)
+            Assert.False(Directory.Exists(Path.Combine(w.Folder, "DRAMEVIA Installer")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChoosingProductEnablesVersionsInstanceNameAndBrowse()
         Using w As New WorkFolder
             Dim frm = WorkFolder.OpenMain()

@@ -66,6 +66,26 @@ Public Class StartTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub StartKeepsProgramWhenServedBuildIsNotNewer()
+        Dim strZip As String = Path.Combine(WorkFolder.UpdateServerFolder, "LiveUpdate", "DRAMEVIA SQL Installer.zip")
+        Using w As New WorkFolder
+            Dim strBuild As String = Path.Combine(w.Folder, "build")
+            WriteProgram(strBuild, GetType(frmMain).Assembly.GetName().Version, Path.Combine(w.Folder, "started.txt"))
+            ZipFile.CreateFromDirectory(strBuild, strZip)
+            Dim p As Process = StartProgram(w.Folder)
+            Try
+                Assert.NotEqual("", FindWindow("^DRAMEVIA Installer "))
+                Assert.False(p.WaitForExit(3000))
+            Finally
+                File.Delete(strZip)
+                If Not p.HasExited Then p.Kill()
+            End Try
+            Assert.False(File.Exists(Path.Combine(w.Folder, "DRAMEVIA Installer.exe.old")))
+            Assert.False(File.Exists(Path.Combine(w.Folder, "started.txt")))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Writes a "DRAMEVIA Installer.exe" of the given version that only writes the marker file.
     ''' </summary>
