@@ -196,7 +196,7 @@ Public Class Batch
             outputs.Add(If(Accept("OUTPUT"), strToken, Nothing))
         Loop While Accept(",")
 
-        Dim order As String() = {"@rootkey", "@key", "@value_name", If(strProcedure = "xp_instance_regwrite", "@type", "@value"), "@value"}
+        Dim order As String() = If(strProcedure = "xp_instance_regwrite", {"@rootkey", "@key", "@value_name", "@type", "@value"}, {"@rootkey", "@key", "@value_name", "@value"})
         Dim Arg = Function(strName As String) As Integer
                       Dim index As Integer = names.IndexOf(strName)
                       If index < 0 Then index = Array.IndexOf(order, strName)
@@ -206,10 +206,10 @@ Public Class Batch
         Dim strKey As String = CStr(args(Arg("@key"))) & "\" & CStr(args(Arg("@value_name")))
         Select Case strProcedure
             Case "xp_instance_regwrite"
-                Dim value As Object = args(If(names.Contains("@value"), names.IndexOf("@value"), 4))
+                Dim value As Object = args(Arg("@value"))
                 State(strKey) = If(CStr(args(Arg("@type"))).ToUpperInvariant() = "REG_DWORD", CObj(CInt(value)), CObj(CStr(value)))
             Case "xp_instance_regread"
-                Dim strOutput As String = outputs(If(names.Contains("@value"), names.IndexOf("@value"), 3))
+                Dim strOutput As String = outputs(Arg("@value"))
                 If strOutput Is Nothing Then Throw New SqlError("The value argument must be OUTPUT.")
                 Assign(strOutput, If(State.ContainsKey(strKey), State(strKey), Nothing))
             Case Else

@@ -7,9 +7,10 @@ Module Program
     Function Main(ByVal args As String()) As Integer
         ' Run by the installer from a Windows path, the stand-in's own path may hold backslashes.
         Dim strSelf As String = Reflection.Assembly.GetEntryAssembly().Location
+        Dim strFolder As String = strSelf.Substring(0, strSelf.LastIndexOfAny({"/"c, "\"c}) + 1)
         Dim strName As String = Environment.GetEnvironmentVariable("STANDIN_NAME")
         Environment.SetEnvironmentVariable("STANDIN_NAME", Nothing)
-        If String.IsNullOrEmpty(strName) Then strName = strSelf.Substring(strSelf.LastIndexOfAny({"/"c, "\"c}) + 1)
+        If String.IsNullOrEmpty(strName) Then strName = strSelf.Substring(strFolder.Length)
         strName = Path.GetFileNameWithoutExtension(strName.Trim())
         Dim strLog As String = Environment.GetEnvironmentVariable("STANDIN_LOG")
         If String.IsNullOrEmpty(strLog) Then strLog = "/tmp/dramevia-standin.log"
@@ -18,7 +19,7 @@ Module Program
         Select Case strName.ToLowerInvariant()
             Case "extractfile"
                 ' The package's DotNetZip.dll is served as Ionic.Zip.dll, the name the installer fetches.
-                AddHandler AppDomain.CurrentDomain.AssemblyResolve, Function(s, e) Reflection.Assembly.LoadFrom(strSelf.Substring(0, strSelf.LastIndexOfAny({"/"c, "\"c}) + 1) & "Ionic.Zip.dll")
+                AddHandler AppDomain.CurrentDomain.AssemblyResolve, Function(s, e) Reflection.Assembly.LoadFrom(strFolder & "Ionic.Zip.dll")
                 ExtractZip(FindPath(String.Join(" ", args)))
             Case "psexec"
                 Dim rest As String() = args.Where(Function(a) a <> "-s" AndAlso a <> "-i").ToArray()
@@ -31,9 +32,9 @@ Module Program
             Case Else
                 ' An SQL 2014 package run with /q unpacks setup.exe into a folder named after it.
                 If args.Length = 1 AndAlso args(0) = "/q" Then
-                    Dim strFolder As String = Path.Combine(Environment.CurrentDirectory, strName.Split("."c)(0))
-                    Directory.CreateDirectory(strFolder)
-                    File.Copy(strSelf, Path.Combine(strFolder, "setup.exe"), True)
+                    Dim strPackage As String = Path.Combine(Environment.CurrentDirectory, strName.Split("."c)(0))
+                    Directory.CreateDirectory(strPackage)
+                    File.Copy(strSelf, Path.Combine(strPackage, "setup.exe"), True)
                 End If
         End Select
         Return 0
