@@ -16,8 +16,8 @@ Public Class LiveUpdate
     ''' True when a newer build was put in place and started, so the caller should close.
     ''' </summary>
     Public Function deployupdate() As Boolean
-        Dim strUpdateFolder As String = Environment.CurrentDirectory & "\Update" & DateAndTime.Now.ToString("yyyyMMdd")
-        Dim strZipFile As String = strUpdateFolder & "\" & ZipFileName
+        Dim strUpdateFolder As String = Path.Combine(Environment.CurrentDirectory, "Update" & DateAndTime.Now.ToString("yyyyMMdd"))
+        Dim strZipFile As String = Path.Combine(strUpdateFolder, ZipFileName)
         Directory.CreateDirectory(strUpdateFolder)
         Try
             Using client As New WebClient()
@@ -28,19 +28,21 @@ Public Class LiveUpdate
         End Try
         ZipFile.ExtractToDirectory(strZipFile, strUpdateFolder)
 
-        Dim strNewExe As String = strUpdateFolder & "\" & ExeFileName
+        Dim strNewExe As String = Path.Combine(strUpdateFolder, ExeFileName)
         If Not File.Exists(strNewExe) OrElse AssemblyName.GetAssemblyName(strNewExe).Version <= Assembly.GetExecutingAssembly().GetName().Version Then
             Return False
         End If
 
         ' Windows keeps the running program's file in use, so it is moved aside, not overwritten.
-        Dim strExe As String = Environment.CurrentDirectory & "\" & ExeFileName
+        ' Paths are joined with Path.Combine: Mono takes a started program's base folder from
+        ' its path up to the last "/".
+        Dim strExe As String = Path.Combine(Environment.CurrentDirectory, ExeFileName)
         If File.Exists(strExe) Then
             If File.Exists(strExe & ".old") Then File.Delete(strExe & ".old")
             File.Move(strExe, strExe & ".old")
         End If
         For Each strFile As String In Directory.GetFiles(strUpdateFolder)
-            If Path.GetFileName(strFile) <> ZipFileName Then File.Copy(strFile, Environment.CurrentDirectory & "\" & Path.GetFileName(strFile), True)
+            If Path.GetFileName(strFile) <> ZipFileName Then File.Copy(strFile, Path.Combine(Environment.CurrentDirectory, Path.GetFileName(strFile)), True)
         Next
         Process.Start(strExe)
         Return True

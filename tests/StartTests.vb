@@ -62,7 +62,8 @@ Public Class StartTests
                 If File.Exists(strMarker) Then Exit For
                 Threading.Thread.Sleep(100)
             Next
-            Assert.True(File.Exists(strMarker))
+            ' The new build was started from the program's own folder, where its DLLs are found.
+            Assert.Equal(w.Folder, File.ReadAllText(strMarker).TrimEnd("/"c))
         End Using
     End Sub
 
@@ -87,7 +88,8 @@ Public Class StartTests
     End Sub
 
     ''' <summary>
-    ''' Writes a "DRAMEVIA Installer.exe" of the given version that only writes the marker file.
+    ''' Writes a "DRAMEVIA Installer.exe" of the given version that only writes its base folder to
+    ''' the marker file.
     ''' </summary>
     Private Shared Sub WriteProgram(ByVal strFolder As String, ByVal version As Version, ByVal strMarker As String)
         Directory.CreateDirectory(strFolder)
@@ -97,7 +99,8 @@ Public Class StartTests
         Dim main = tb.DefineMethod("Main", MethodAttributes.Public Or MethodAttributes.Static, GetType(Void), Type.EmptyTypes)
         Dim il = main.GetILGenerator()
         il.Emit(OpCodes.Ldstr, strMarker)
-        il.Emit(OpCodes.Ldstr, "started")
+        il.Emit(OpCodes.Call, GetType(AppDomain).GetProperty("CurrentDomain").GetGetMethod())
+        il.Emit(OpCodes.Callvirt, GetType(AppDomain).GetProperty("BaseDirectory").GetGetMethod())
         il.Emit(OpCodes.Call, GetType(File).GetMethod("WriteAllText", {GetType(String), GetType(String)}))
         il.Emit(OpCodes.Ret)
         tb.CreateType()
