@@ -4,9 +4,11 @@ Public Enum SQLVersion
     SQL2000SP4
     SQL2005
     SQL2008
-    SQL2008R2
     SQL2012
     SQL2014
+    ' The install commands for SQL Server 2005's setup are read under this name. Last, so that
+    ' the values after it stay their own.
+    SQL2008R2 = SQL2005
 End Enum
 
 Public Enum VersionWindow

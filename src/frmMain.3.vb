@@ -207,7 +207,7 @@ Partial Public Class frmMain
         End Select
 
 
-        Me.Close()
+        If Not bgInstallSQL2000.IsBusy Then Me.Close()
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -87,13 +87,16 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' PsExec must already be in the "DRAMEVIA Installer" folder when a "Run with SYSTEM account"
-    ''' box is ticked.
+    ''' When a "Run with SYSTEM account" box is ticked, PsExec is downloaded to the "DRAMEVIA
+    ''' Installer" folder if it is missing; False when it is still not there.
     ''' </summary>
     Private Function SetupPrerequisites() As Boolean
         If (chkSQLRunWithSystem.Checked OrElse chkStudioRunWithSystem.Checked OrElse chkDotnetRunWithSystem.Checked) AndAlso Not File.Exists(strUpdateDirectoty & "\PsExec.exe") Then
-            CommonFunction.ShowExclamation("Không tìm thấy file " & strUpdateDirectoty & "\PsExec.exe")
-            Return False
+            DownloadFile(strPsExecLink, strUpdateDirectoty & "\PsExec.exe")
+            If Not File.Exists(strUpdateDirectoty & "\PsExec.exe") Then
+                CommonFunction.ShowExclamation("Không tìm thấy file " & strUpdateDirectoty & "\PsExec.exe")
+                Return False
+            End If
         End If
         Return True
     End Function

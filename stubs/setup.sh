@@ -1,14 +1,17 @@
 #!/bin/bash
 # Builds the stand-ins and starts them: the update server stand-in (python3's http.server on
 # 127.0.0.1:18080, the UrlUpdate setting) serving stubs/out/www, the SQL Server stand-in on
-# 127.0.0.1:14330 with a local Kerberos realm, and stubs/out/path, the folder of scripts that
-# stand in for the Windows programs started by bare name. Nothing it makes is committed.
+# 127.0.0.1:14330 with a local Kerberos realm, stubs/out/path, the folder of scripts that
+# stand in for the Windows programs started by bare name, and the System.ServiceProcess stand-in
+# (stubs/ServiceProcess, for MONO_PATH). Nothing it makes is committed.
 set -e
 cd "$(dirname "$0")"
 STUBS="$PWD"
 OUT="$STUBS/out"
 mkdir -p "$OUT/www/LiveUpdate" "$OUT/path"
 
+# The framework's public key, which the System.ServiceProcess stand-in is delay-signed with.
+sn -q -e /usr/lib/mono/4.5/System.ServiceProcess.dll "$OUT/ServiceProcess.pub" >/dev/null
 dotnet build -c Release -v q -nologo StandIn/StandIn.vbproj >/dev/null
 dotnet build -c Release -v q -nologo SqlServer/SqlServer.vbproj >/dev/null
 STANDIN="$STUBS/StandIn/bin/Release/net48/StandIn.exe"

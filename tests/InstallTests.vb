@@ -1,28 +1,10 @@
+Imports System.Text.RegularExpressions
+
 ''' <summary>
 ''' Each install runs through the main window's own controls against the update server stand-in
 ''' and the Windows-program stand-ins, whose calls the stand-in log records.
 ''' </summary>
 Public Class InstallTests
-
-    ''' <summary>
-    ''' Mono can't start a command line that holds an odd number of single quotes, and the generated
-    ''' sa password may hold one; such a start is tried again, with a new password.
-    ''' </summary>
-    Private Shared Sub InstallInstance(ByVal strProduct As String, ByVal version As Func(Of frmMain, RadioButton), ByVal strInstance As String)
-        For attempt As Integer = 1 To 10
-            Dim frm = WorkFolder.OpenMain()
-            frm.lstProduct.SelectedItem = strProduct
-            version(frm).Checked = True
-            frm.cboInstanceName.Text = strInstance
-            Try
-                frm.btnInstall.PerformClick()
-                Assert.True(frm.IsDisposed)
-                Return
-            Catch ex As ComponentModel.Win32Exception
-                frm.Dispose()
-            End Try
-        Next
-    End Sub
 
     Private Shared Function OpenTab(ByVal index As Integer) As frmMain
         Dim frm = WorkFolder.OpenMain()
@@ -31,24 +13,73 @@ Public Class InstallTests
     End Function
 
     <Fact>
-    Public Sub SqlInstallDownloadsPackageRunsSetupThenCreatesProductLogin()
+    Public Sub SqlInstallRunsSetupCreatesLoginShowsSaPasswordThenRefusesSameName()
         Using w As New WorkFolder
-            InstallInstance("DRAMEVIA SME.NET 2021", Function(f) f.rdSQL2014, "SMEDATA")
+            Dim strName As String = w.InstallInstance("DRAMEVIA SME.NET 2021", Function(f) f.rdSQL2014, "SMEDATA")
             Assert.True(File.Exists(Path.Combine(w.Folder, "DRAMEVIA Installer", "SQLEXPR_x64_ENU.exe")))
             Assert.Contains("SQLEXPR_x64_ENU /q" & vbLf, w.Log)
-            Assert.Matches("setup /QS /ACTION=Install .*/INSTANCENAME=SMEDATA .*/SECURITYMODE=SQL /SAPWD=\S+ /TCPENABLED=1", w.Log)
-            Assert.Contains("sqlcmd -S .SMEDATA -Q EXEC sp_addlogin 'MISASME2021'", w.LogWith("sqlcmd"))
+            Dim setup As Match = Regex.Match(w.Log, "setup /QS /ACTION=Install .*/INSTANCENAME=" & strName & " .*/SECURITYMODE=SQL /SAPWD=(\S+) /TCPENABLED=1")
+            Assert.True(setup.Success)
+            Assert.Equal({setup.Groups(1).Value}, w.Messages)
+            Assert.Contains("sqlcmd -S ." & strName & " -Q EXEC sp_addlogin 'MISASME2021'", w.LogWith("sqlcmd -S ." & strName))
+
+            w.Messages.Clear()
+            Dim strLog As String = w.Log
+            Dim frm = WorkFolder.OpenMain()
+            frm.lstProduct.SelectedItem = "DRAMEVIA SME.NET 2021"
+            frm.rdSQL2014.Checked = True
+            frm.cboInstanceName.Text = strName
+            frm.btnInstall.PerformClick()
+            Assert.Equal({"InstanceName này đã tồn tại."}, w.Messages)
+            Assert.Equal(strLog, w.Log)
+            Assert.True(frm.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Sql2005InstallRunsServicePackSetupThenCreatesProductLogin()
+        Using w As New WorkFolder
+            Dim strName As String = w.InstallInstance("DRAMEVIA CUKCUK", Function(f) f.rdSQL2005, "CUKCUK")
+            Assert.Contains("SQL2005SP4 /qb addlocal=SQL_Engine,SQL_Data_Files,SQL_Replication InstanceName=" & strName & " ", w.Log)
+            Assert.Contains("sqlcmd -S ." & strName & " -Q EXEC sp_addlogin 'MISACUKCUKVN'", w.LogWith("sqlcmd -S ." & strName))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The window stays open while setupsql runs, and closes once the service is started and the
+    ''' login made.
+    ''' </summary>
+    <Fact>
+    Public Sub Sql2000InstallRunsSetupWithAnswerFileThenStartsServiceCreatesLoginAndCloses()
+        Using w As New WorkFolder
+            Dim frm = WorkFolder.OpenMain()
+            frm.lstProduct.SelectedItem = "DRAMEVIA SME 7.9"
+            frm.rdSQL2000.Checked = True
+            frm.cboInstanceName.Text = "SME2000"
+            frm.btnInstall.PerformClick()
+            Dim bClosedAtOnce As Boolean = frm.IsDisposed
+            For i As Integer = 1 To 300
+                If frm.IsDisposed AndAlso Not frm.bgInstallSQL2000.IsBusy Then Exit For
+                WorkFolder.Pump()
+            Next
+            Assert.False(bClosedAtOnce)
+            Assert.True(frm.IsDisposed)
+            Assert.Matches("setupsql -S -f1 .*SQLServer2000.SME2000\.iss", w.Log)
+            Assert.Contains("InstanceName=SME2000" & vbCrLf & "[DlgSQLSecurity-0]" & vbCrLf & "LoginMode=2" & vbCrLf & "szPwd='",
+                            File.ReadAllText(Path.Combine(w.Folder, "DRAMEVIA Installer", "SQLServer2000", "SME2000.iss")))
+            Assert.Contains("sc start MSSQL$SME2000", w.LogWith("sc start"))
+            Assert.Contains("osql -E -S .SME2000 -Q EXEC sp_addlogin 'MISASME79'", w.LogWith("osql"))
         End Using
     End Sub
 
     <Fact>
     Public Sub MsdeInstallExtractsPackageStartsServiceAndCreatesLoginWithOsql()
         Using w As New WorkFolder
-            InstallInstance("DRAMEVIA SME 7.9", Function(f) f.rdMSDE, "SME79")
+            Dim strName As String = w.InstallInstance("DRAMEVIA SME 7.9", Function(f) f.rdMSDE, "SME79")
             Assert.Contains("ExtractFile ", w.Log)
-            Assert.Matches("setup /qb InstanceName=SME79 DisableNetworkProtocols=0 .*SAPWD=\S+", w.Log)
-            Assert.Contains("sc start MSSQL$SME79", w.LogWith("sc start"))
-            Assert.Contains("osql -E -S .SME79 -Q EXEC sp_addlogin 'MISASME79'", w.LogWith("osql"))
+            Assert.Matches("setup /qb InstanceName=" & strName & " DisableNetworkProtocols=0 .*SAPWD=\S+", w.Log)
+            Assert.Contains("sc start MSSQL$" & strName, w.LogWith("sc start"))
+            Assert.Contains("osql -E -S ." & strName & " -Q EXEC sp_addlogin 'MISASME79'", w.LogWith("osql"))
         End Using
     End Sub
 
@@ -59,6 +90,20 @@ Public Class InstallTests
             frm.rdStudio2005.Checked = True
             frm.btnInstall.PerformClick()
             Assert.Contains("Studio2005x64 /qb addlocal=all", w.Log)
+            Assert.Equal({"Cài đặt thành công."}, w.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Studio2008WithBoxUntickedDownloadsPsExecAndRunsSetupThroughIt()
+        Using w As New WorkFolder
+            Dim frm = OpenTab(1)
+            frm.rdStudio2008.Checked = True
+            frm.chkStudioRunWithSystem.Checked = False
+            frm.btnInstall.PerformClick()
+            Assert.True(File.Exists(Path.Combine(w.Folder, "DRAMEVIA Installer", "PsExec.exe")))
+            Assert.Matches("PsExec -s -i .*Studio2008x64\.exe /QS /ACTION=Install", w.Log)
+            Assert.Contains("Studio2008x64 /QS /ACTION=Install", w.Log)
             Assert.Equal({"Cài đặt thành công."}, w.Messages)
         End Using
     End Sub

@@ -4,26 +4,57 @@
 Public Class SqlConfigTests
 
     ''' <summary>
-    ''' The program's start, whose handler reports an error that no code caught.
-    ''' </summary>
-    Private Shared app As Global.CallaRex.My.MyApplication
-
-    ''' <summary>
-    ''' Opens SQL Config from the main window. Under Mono its services list can't be read: its
-    ''' Load reports NotImplementedException, and the window stays open.
+    ''' Opens SQL Config from the main window; its Load lists the services without a message.
     ''' </summary>
     Private Shared Function OpenConfig(ByVal w As WorkFolder, ByVal strServer As String) As frmSQLConfig
-        If app Is Nothing Then app = New Global.CallaRex.My.MyApplication()
         Dim frm = WorkFolder.OpenMain()
         frm.btnSQLConfig.PerformClick()
         WorkFolder.Pump()
         Dim config = Application.OpenForms.OfType(Of frmSQLConfig).Single()
         Assert.True(config.Visible)
-        Assert.Equal({New NotImplementedException().Message}, w.Messages)
-        w.Messages.Clear()
+        Assert.Empty(w.Messages)
         config.cboServer.Text = strServer
         Return config
     End Function
+
+    ''' <summary>
+    ''' The services list's columns for the service, after the row is clicked.
+    ''' </summary>
+    Private Shared Function ClickService(ByVal config As frmSQLConfig, ByVal strService As String) As String()
+        Dim lvwServices = CType(config.Controls.Find("lvwServices", True).Single(), ListView)
+        Dim row As ListViewItem = lvwServices.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = strService)
+        row.Selected = True
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lvwServices, {EventArgs.Empty})
+        Return row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(c) c.Text).ToArray()
+    End Function
+
+    Private Shared Function ServerList(ByVal config As frmSQLConfig) As String()
+        config.cboServer.DroppedDown = True
+        config.cboServer.DroppedDown = False
+        Return config.cboServer.Items.Cast(Of String).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub InstalledInstanceServiceStopsAndStartsAndIsOfferedWhileRunning()
+        Using w As New WorkFolder
+            Dim strName As String = w.InstallInstance("DRAMEVIA SME.NET 2021", Function(f) f.rdSQL2014, "CONFIG")
+            w.Messages.Clear()
+            Dim config = OpenConfig(w, "")
+            Dim strService As String = "MSSQL$" & strName
+            Assert.Equal({"SQL Server (" & strName & ")", strService, "Running", "Win32OwnProcess"}, ClickService(config, strService))
+            Assert.Contains(".\" & strName, ServerList(config))
+
+            Assert.False(config.cmdStart.Enabled)
+            config.cmdStop.PerformClick()
+            Assert.Equal("Stopped", ClickService(config, strService)(2))
+            Assert.DoesNotContain(".\" & strName, ServerList(config))
+
+            config.cmdStart.PerformClick()
+            Assert.Equal("Running", ClickService(config, strService)(2))
+            Assert.Contains(".\" & strName, ServerList(config))
+            Assert.Empty(w.Messages)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub MixModeSetThenReported()

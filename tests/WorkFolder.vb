@@ -56,12 +56,45 @@ Public Class WorkFolder
         Next
     End Sub
 
+    ''' <summary>
+    ''' Message boxes are answered, and the sa password window closed with its own button; its
+    ''' password is kept among the messages.
+    ''' </summary>
     Private Sub boxTimer_Tick(sender As Object, e As EventArgs) Handles boxTimer.Tick
         For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
             Messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
             box.DialogResult = DialogResult.OK
         Next
+        For Each frm As frmPassword In Application.OpenForms.OfType(Of frmPassword).Where(Function(f) f.Visible).ToList()
+            Messages.Add(frm.txtPassword.Text)
+            frm.btnClose.PerformClick()
+        Next
     End Sub
+
+    ''' <summary>
+    ''' Creates an instance through the main window and returns its name. Mono parses a started
+    ''' program's command line like a shell: it can't start one with an odd number of single quotes,
+    ''' and drops quotes and backslashes. An install whose generated sa password holds either is
+    ''' done again under a new name, so that setup gets the password that the program shows.
+    ''' </summary>
+    Public Function InstallInstance(ByVal strProduct As String, ByVal version As Func(Of frmMain, RadioButton), ByVal strInstance As String) As String
+        For attempt As Integer = 1 To 20
+            Dim strName As String = strInstance & attempt
+            Messages.Clear()
+            Dim frm = OpenMain()
+            frm.lstProduct.SelectedItem = strProduct
+            version(frm).Checked = True
+            frm.cboInstanceName.Text = strName
+            Try
+                frm.btnInstall.PerformClick()
+                Assert.True(frm.IsDisposed)
+                If Not Messages.Any(Function(m) m.IndexOfAny({"'"c, "\"c}) >= 0) Then Return strName
+            Catch ex As ComponentModel.Win32Exception
+                frm.Dispose()
+            End Try
+        Next
+        Throw New InvalidOperationException("No install of " & strInstance & " got its password.")
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         boxTimer.Dispose()

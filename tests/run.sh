@@ -4,10 +4,13 @@ cd "$(dirname "$0")/.."
 bash stubs/setup.sh || exit 1
 dotnet build -c Release -v q -nologo tests/CallaRex.Tests.vbproj || exit 1
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+# Each run starts with no services and an empty HKLM.
+rm -rf tests/out
 mkdir -p tests/out
-rm -f tests/out/results.xml
 export PATH="$PWD/stubs/out/path:$PATH" MONO_IOMAP=all \
-    KRB5_CONFIG="$PWD/stubs/out/krb5/krb5.conf" KRB5CCNAME="FILE:$PWD/stubs/out/krb5/ccache" UPDATE_SERVER_DIR="$PWD/stubs/out/www"
+    KRB5_CONFIG="$PWD/stubs/out/krb5/krb5.conf" KRB5CCNAME="FILE:$PWD/stubs/out/krb5/ccache" UPDATE_SERVER_DIR="$PWD/stubs/out/www" \
+    MONO_PATH="$PWD/stubs/ServiceProcess/bin/Release/net48" STANDIN_SERVICES="$PWD/tests/out/services.txt" \
+    MONO_REGISTRY_PATH="$PWD/tests/out/registry"
 xvfb-run -a -s "-screen 0 1024x768x24" mono "$RUNNER" tests/bin/Release/net48/CallaRex.Tests.dll \
     -noshadow -parallel none -xml tests/out/results.xml
 rc=$?

@@ -2,6 +2,10 @@
 ' and .NET setups, PsExec, ExtractFile, certutil, sc, osql, sqlcmd, and the document opener
 ' (xdg-open). It acts by its own file name, or by STANDIN_NAME where a PATH script starts it.
 ' Each call is logged as "<name> <arguments>" to STANDIN_LOG (default: /tmp/dramevia-standin.log).
+' SQL setups and sc act on the services of the System.ServiceProcess stand-in (STANDIN_SERVICES).
+Imports System.ServiceProcess
+Imports System.Text.RegularExpressions
+
 Module Program
 
     Function Main(ByVal args As String()) As Integer
@@ -29,6 +33,14 @@ Module Program
                 Return p.ExitCode
             Case "certutil"
                 If args.Length = 2 AndAlso args(0) = "-generateSSTFromWU" Then File.WriteAllText(args(1), "roots")
+            Case "sc"
+                Try
+                    Dim service As New ServiceController(args(1))
+                    If args(0) = "start" Then service.Start() Else service.Stop()
+                Catch ex As InvalidOperationException
+                    Console.Error.WriteLine(ex.Message)
+                    Return 1060
+                End Try
             Case Else
                 ' An SQL 2014 package run with /q unpacks setup.exe into a folder named after it.
                 If args.Length = 1 AndAlso args(0) = "/q" Then
@@ -36,9 +48,28 @@ Module Program
                     Directory.CreateDirectory(strPackage)
                     File.Copy(strSelf, Path.Combine(strPackage, "setup.exe"), True)
                 End If
+                RegisterInstance(args)
         End Select
         Return 0
     End Function
+
+    ''' <summary>
+    ''' An SQL setup, with an instance name in its arguments or in the answer file after -f1,
+    ''' registers the instance as SQL Server's setup does: the service MSSQL$<instance>, running
+    ''' where the command starts it itself, and a value under HKLM "Instance Names\SQL".
+    ''' </summary>
+    Private Sub RegisterInstance(ByVal args As String())
+        Dim strArgs As String = String.Join(" ", args)
+        Dim iAnswerFile As Integer = Array.IndexOf(args, "-f1")
+        Dim instance As Match = Regex.Match(If(iAnswerFile >= 0, File.ReadAllText(args(iAnswerFile + 1)), strArgs), "InstanceName=(\S+)", RegexOptions.IgnoreCase)
+        If Not instance.Success Then Return
+        Dim strInstance As String = instance.Groups(1).Value
+        Dim strStatus As String = If(strArgs.Contains("/SQLSVCSTARTUPTYPE=Automatic") OrElse strArgs.Contains("SQLAUTOSTART=1"), "Running", "Stopped")
+        File.AppendAllText(Environment.GetEnvironmentVariable("STANDIN_SERVICES"), "MSSQL$" & strInstance & vbTab & "SQL Server (" & strInstance & ")" & vbTab & strStatus & vbLf)
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Microsoft SQL Server\Instance Names\SQL")
+            key.SetValue(strInstance, "MSSQL." & strInstance)
+        End Using
+    End Sub
 
     Private Function Quote(ByVal strArg As String) As String
         Return If(strArg.Contains(" "), """" & strArg & """", strArg)
