@@ -61,7 +61,7 @@ Public Class WebUpdate
  
                 outputStream.Write(buffer, 0, read)
  
-                args.downloaded = read
+                args.downloaded += read
                 args.total = size
                 RaiseEvent bytesDownloaded(args)
             End While

@@ -43,7 +43,7 @@ Partial Public Class frmMain
                         ' logins made later through strAddUser could not sign in. This SQL2014
                         ' form also skips HasSecurityBackupAndDebugPrivilegesCheck, which the
                         ' SQL2012 strings leave in place.
-                        strInstallCommand = "/QS /ACTION=Install /SkipRules=HasSecurityBackupAndDebugPrivilegesCheck PerfMonCounterNotCorruptedCheck RebootRequiredCheck FacetPowerShellCheck AclPermissionsFacet /Hideconsole /INDICATEPROGRESS=0 /FEATURES=SQLEngine /INSTANCENAME=" & cboInstanceName.Text & " /BROWSERSVCSTARTUPTYPE=Automatic /SQLSVCSTARTUPTYPE=Automatic /SQLSYSADMINACCOUNTS=""Builtin\Administrators"" /SQLSVCACCOUNT=""NT AUTHORITY\SYSTEM"" /SECURITYMODE=SQL /SAPWD=" & strPassword & " /TCPENABLED=1 /ERRORREPORTING=0 /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS /IACCEPTSQLSERVERLICENSETERMS=1 /ADDCURRENTUSERASSQLADMIN=1 /ENABLERANU=1 /ERRORREPORTING=1 /SQMREPORTING=0"
+                        strInstallCommand = "/QS /ACTION=Install /SkipRules=HasSecurityBackupAndDebugPrivilegesCheck PerfMonCounterNotCorruptedCheck RebootRequiredCheck FacetPowerShellCheck AclPermissionsFacet /Hideconsole /INDICATEPROGRESS=0 /FEATURES=SQLEngine /INSTANCENAME=" & cboInstanceName.Text & " /BROWSERSVCSTARTUPTYPE=Automatic /SQLSVCSTARTUPTYPE=Automatic /SQLSYSADMINACCOUNTS=""Builtin\Administrators"" /SQLSVCACCOUNT=""NT AUTHORITY\SYSTEM"" /SECURITYMODE=SQL /SAPWD=" & strPassword & " /TCPENABLED=1 /ERRORREPORTING=0 /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS /IACCEPTSQLSERVERLICENSETERMS=1 /ADDCURRENTUSERASSQLADMIN=1 /ENABLERANU=1 /SQMREPORTING=0"
                     End If
 
                 Case "DRAMEVIA AMIS ACT"
@@ -51,7 +51,7 @@ Partial Public Class frmMain
                     ' Only SQL2008 builds a command for this product. strAddUser is set whatever
                     ' the version, but it is used only when a command was built.
                     If eSQLVersion = SQLVersion.SQL2008 Then
-                        strInstallCommand = "/QS /ACTION=Install /SkipRules=PerfMonCounterNotCorruptedCheck RebootRequiredCheck FacetPowerShellCheck AclPermissionsFacet /Hideconsole /INDICATEPROGRESS=0 /FEATURES=SQLEngine /INSTANCENAME=" & cboInstanceName.Text & " /BROWSERSVCSTARTUPTYPE=Automatic /SQLSVCSTARTUPTYPE=Automatic /SQLSYSADMINACCOUNTS=""Builtin\Administrators"" /SQLSVCACCOUNT=""NT AUTHORITY\SYSTEM"" /SECURITYMODE=SQL /SAPWD=" & strPassword & " /TCPENABLED=1 /ERRORREPORTING=0 /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS /IACCEPTSQLSERVERLICENSETERMS=1 /ADDCURRENTUSERASSQLADMIN=1 /ENABLERANU=1 /ERRORREPORTING=1 /SQMREPORTING=0"
+                        strInstallCommand = "/QS /ACTION=Install /SkipRules=PerfMonCounterNotCorruptedCheck RebootRequiredCheck FacetPowerShellCheck AclPermissionsFacet /Hideconsole /INDICATEPROGRESS=0 /FEATURES=SQLEngine /INSTANCENAME=" & cboInstanceName.Text & " /BROWSERSVCSTARTUPTYPE=Automatic /SQLSVCSTARTUPTYPE=Automatic /SQLSYSADMINACCOUNTS=""Builtin\Administrators"" /SQLSVCACCOUNT=""NT AUTHORITY\SYSTEM"" /SECURITYMODE=SQL /SAPWD=" & strPassword & " /TCPENABLED=1 /ERRORREPORTING=0 /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS /IACCEPTSQLSERVERLICENSETERMS=1 /ADDCURRENTUSERASSQLADMIN=1 /ENABLERANU=1 /SQMREPORTING=0"
                     End If
                     ' sqlcmd is given no -U, so it signs in with the current Windows account,
                     ' which setup made a sysadmin through /ADDCURRENTUSERASSQLADMIN and
@@ -80,7 +80,7 @@ Partial Public Class frmMain
                             strInstallCommand = "/QS /ACTION=Install /SkipRules=PerfMonCounterNotCorruptedCheck RebootRequiredCheck FacetPowerShellCheck AclPermissionsFacet /Hideconsole /INDICATEPROGRESS=0 /FEATURES=SQLEngine /INSTANCENAME=" & cboInstanceName.Text & " /BROWSERSVCSTARTUPTYPE=Automatic /SQLSVCSTARTUPTYPE=Automatic /SQLSYSADMINACCOUNTS=""Builtin\Administrators"" /SQLSVCACCOUNT=""NT AUTHORITY\SYSTEM"" /SECURITYMODE=SQL /SAPWD=" & strPassword & " /TCPENABLED=1 /ERRORREPORTING=0 /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS /IACCEPTSQLSERVERLICENSETERMS=1 /ADDCURRENTUSERASSQLADMIN=1 /ENABLERANU=1 /SQMREPORTING=0"
 
                         Case SQLVersion.SQL2014
-                            strInstallCommand = "/QS /ACTION=Install /SkipRules=HasSecurityBackupAndDebugPrivilegesCheck PerfMonCounterNotCorruptedCheck RebootRequiredCheck FacetPowerShellCheck AclPermissionsFacet /Hideconsole /INDICATEPROGRESS=0 /FEATURES=SQLEngine /INSTANCENAME=" & cboInstanceName.Text & " /BROWSERSVCSTARTUPTYPE=Automatic /SQLSVCSTARTUPTYPE=Automatic /SQLSYSADMINACCOUNTS=""Builtin\Administrators"" /SQLSVCACCOUNT=""NT AUTHORITY\SYSTEM"" /SECURITYMODE=SQL /SAPWD=" & strPassword & " /TCPENABLED=1 /ERRORREPORTING=0 /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS /IACCEPTSQLSERVERLICENSETERMS=1 /ADDCURRENTUSERASSQLADMIN=1 /ENABLERANU=1 /ERRORREPORTING=1 /SQMREPORTING=0"
+                            strInstallCommand = "/QS /ACTION=Install /SkipRules=HasSecurityBackupAndDebugPrivilegesCheck PerfMonCounterNotCorruptedCheck RebootRequiredCheck FacetPowerShellCheck AclPermissionsFacet /Hideconsole /INDICATEPROGRESS=0 /FEATURES=SQLEngine /INSTANCENAME=" & cboInstanceName.Text & " /BROWSERSVCSTARTUPTYPE=Automatic /SQLSVCSTARTUPTYPE=Automatic /SQLSYSADMINACCOUNTS=""Builtin\Administrators"" /SQLSVCACCOUNT=""NT AUTHORITY\SYSTEM"" /SECURITYMODE=SQL /SAPWD=" & strPassword & " /TCPENABLED=1 /ERRORREPORTING=0 /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS /IACCEPTSQLSERVERLICENSETERMS=1 /ADDCURRENTUSERASSQLADMIN=1 /ENABLERANU=1 /SQMREPORTING=0"
 
 
                     End Select
@@ -93,7 +93,7 @@ Partial Public Class frmMain
                             strInstallCommand = "/QS /ACTION=Install /SkipRules=PerfMonCounterNotCorruptedCheck RebootRequiredCheck FacetPowerShellCheck AclPermissionsFacet /Hideconsole /INDICATEPROGRESS=0 /FEATURES=SQLEngine /INSTANCENAME=" & cboInstanceName.Text & " /BROWSERSVCSTARTUPTYPE=Automatic /SQLSVCSTARTUPTYPE=Automatic /SQLSYSADMINACCOUNTS=""Builtin\Administrators"" /SQLSVCACCOUNT=""NT AUTHORITY\SYSTEM"" /SECURITYMODE=SQL /SAPWD=" & strPassword & " /TCPENABLED=1 /ERRORREPORTING=0 /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS /IACCEPTSQLSERVERLICENSETERMS=1 /ADDCURRENTUSERASSQLADMIN=1 /ENABLERANU=1 /SQMREPORTING=0"
 
                         Case SQLVersion.SQL2014
-                            strInstallCommand = "/QS /ACTION=Install /SkipRules=HasSecurityBackupAndDebugPrivilegesCheck PerfMonCounterNotCorruptedCheck RebootRequiredCheck FacetPowerShellCheck AclPermissionsFacet /Hideconsole /INDICATEPROGRESS=0 /FEATURES=SQLEngine /INSTANCENAME=" & cboInstanceName.Text & " /BROWSERSVCSTARTUPTYPE=Automatic /SQLSVCSTARTUPTYPE=Automatic /SQLSYSADMINACCOUNTS=""Builtin\Administrators"" /SQLSVCACCOUNT=""NT AUTHORITY\SYSTEM"" /SECURITYMODE=SQL /SAPWD=" & strPassword & " /TCPENABLED=1 /ERRORREPORTING=0 /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS /IACCEPTSQLSERVERLICENSETERMS=1 /ADDCURRENTUSERASSQLADMIN=1 /ENABLERANU=1 /ERRORREPORTING=1 /SQMREPORTING=0"
+                            strInstallCommand = "/QS /ACTION=Install /SkipRules=HasSecurityBackupAndDebugPrivilegesCheck PerfMonCounterNotCorruptedCheck RebootRequiredCheck FacetPowerShellCheck AclPermissionsFacet /Hideconsole /INDICATEPROGRESS=0 /FEATURES=SQLEngine /INSTANCENAME=" & cboInstanceName.Text & " /BROWSERSVCSTARTUPTYPE=Automatic /SQLSVCSTARTUPTYPE=Automatic /SQLSYSADMINACCOUNTS=""Builtin\Administrators"" /SQLSVCACCOUNT=""NT AUTHORITY\SYSTEM"" /SECURITYMODE=SQL /SAPWD=" & strPassword & " /TCPENABLED=1 /ERRORREPORTING=0 /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS /IACCEPTSQLSERVERLICENSETERMS=1 /ADDCURRENTUSERASSQLADMIN=1 /ENABLERANU=1 /SQMREPORTING=0"
 
 
                     End Select
@@ -368,14 +368,14 @@ Partial Public Class frmMain
 
                 If eSQLVersion = SQLVersion.MSDE Then
                     ' The MSDE service is started by hand under the MSSQL$<instance> name that
-                    ' named instances use. sc is launched but this code does not wait for it.
+                    ' named instances use. sc is waited for, so the login tool finds it running.
                     Dim procInstallStart As Process = Process.Start("sc", "start MSSQL$" & cboInstanceName.Text)
+                    procInstallStart.WaitForExit()
                 End If
                 If strAddUser <> String.Empty Then
                     ' If sqlcmd or osql cannot be started, for example because it is not on the
-                    ' PATH, Process.Start throws and the exception is swallowed. The install is
-                    ' then left without the product login and no message is shown. The tool is not
-                    ' waited for either.
+                    ' PATH, Process.Start throws and its message is shown: the install is then left
+                    ' without the product login. The tool is not waited for.
                     Try
                         If eSQLVersion = SQLVersion.MSDE Then
                             ' The tool follows eSQLVersion, so strAddUser must use that tool's
@@ -385,6 +385,7 @@ Partial Public Class frmMain
                             Dim ExeProcess As Process = Process.Start("sqlcmd", strAddUser)
                         End If
                     Catch ex As Exception
+                        CommonFunction.ShowExclamation(ex.Message)
                     End Try
                 End If
             End If

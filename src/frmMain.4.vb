@@ -107,6 +107,8 @@ Partial Public Class frmMain
                         System.Diagnostics.Process.Start(UrlPath, "-S -f1 """ & fileSetup & """").WaitForExit()
                     End If
                 End If
+                ' The answer file holds the sa password, so it is removed once setup has run.
+                IO.File.Delete(fileSetup)
             End If
         Catch ex As Exception
             ' Catching here leaves e.Error empty in RunWorkerCompleted.
@@ -120,9 +122,9 @@ Partial Public Class frmMain
     Private Sub bgInstallSQL2000_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgInstallSQL2000.RunWorkerCompleted
         Try
             ' The service name is MSSQL$ plus the instance, e.g. "SALES" gives "MSSQL$SALES".
-            ' Quotes are stripped so the name stays one quoted argument. sc is not waited on, so
-            ' the check below can run before the service has finished starting.
-            System.Diagnostics.Process.Start("sc ", "start ""MSSQL$" & cboInstanceName.Text.Replace("""", "") & """")
+            ' Quotes are stripped so the name stays one quoted argument. sc is waited on, so osql
+            ' and the check below find the service started.
+            System.Diagnostics.Process.Start("sc ", "start ""MSSQL$" & cboInstanceName.Text.Replace("""", "") & """").WaitForExit()
             System.Diagnostics.Process.Start("osql ", strAddUser)
             lblRunning.Visible = False
             ProgressBar.Style = ProgressBarStyle.Blocks
@@ -410,12 +412,12 @@ Partial Public Class frmMain
         txtSetupFile.Text = strFileDownloaded
     End Sub
     ''' <summary>
-    ''' This also listens to both architecture buttons. When rd2K8RTM is not checked, it rewrites
-    ''' txtSetupFile with whatever strFileDownloaded already holds. The SP1 and SP2 handlers below
-    ''' behave the same way.
+    ''' This also listens to both architecture buttons. When rd2K8RTM or SQL 2008 is not checked, it
+    ''' rewrites txtSetupFile with whatever strFileDownloaded already holds. The SP1 and SP2
+    ''' handlers below behave the same way.
     ''' </summary>
     Private Sub rd2K8RTM_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdSQL1x86.CheckedChanged, rdSQL1x64.CheckedChanged, rd2K8RTM.CheckedChanged
-        If rd2K8RTM.Checked Then
+        If rd2K8RTM.Checked AndAlso rdSQL2008.Checked Then
             If rdSQL1x86.Checked Then
                 strFileDownloaded = strUpdateDirectoty + "\" + strSQL2008RTMx86FileName
             ElseIf rdSQL1x64.Checked Then
@@ -425,7 +427,7 @@ Partial Public Class frmMain
         txtSetupFile.Text = strFileDownloaded
     End Sub
     Private Sub rd2K8SP1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdSQL1x86.CheckedChanged, rdSQL1x64.CheckedChanged, rd2K8SP1.CheckedChanged
-        If rd2K8SP1.Checked Then
+        If rd2K8SP1.Checked AndAlso rdSQL2008.Checked Then
             If rdSQL1x86.Checked Then
                 strFileDownloaded = strUpdateDirectoty + "\" + strSQL2008SP1x86FileName
             ElseIf rdSQL1x64.Checked Then
@@ -435,7 +437,7 @@ Partial Public Class frmMain
         txtSetupFile.Text = strFileDownloaded
     End Sub
     Private Sub rd2K8SP2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdSQL1x86.CheckedChanged, rdSQL1x64.CheckedChanged, rd2K8SP2.CheckedChanged
-        If rd2K8SP2.Checked Then
+        If rd2K8SP2.Checked AndAlso rdSQL2008.Checked Then
             If rdSQL1x86.Checked Then
                 strFileDownloaded = strUpdateDirectoty + "\" + strSQL2008SP2x86FileName
             ElseIf rdSQL1x64.Checked Then

@@ -121,6 +121,7 @@ Partial Public Class frmMain
             Dim msg = "- Hiện tại Tên máy tính là: " & _Info.OSMachineName.ToUpper & vbCrLf & "- Trùng với Tên đăng nhập là: " & _Info.OSUserName.ToUpper & vbCrLf & "- Bạn cần đổi lại Tên máy tính. Sau đó Khởi động lại máy tính rồi thử lại" & vbCrLf & "- Bấm Yes để đổi lại tên máy tính và khởi động lại máy và thực hiện lại." & vbCrLf & "- Bấm No để bỏ qua cảnh báo và tiếp tục thực hiện."
             If MsgBox(msg, MsgBoxStyle.YesNo, Me.Text) = MsgBoxResult.Yes Then
                 Me.Close()
+                Return False
             End If
         End If
         ' Tab 0 is the database server, 1 the studio, 2 the .NET runtime and 3 a chosen program.
@@ -160,7 +161,7 @@ Partial Public Class frmMain
             Case 1
                 If rdStudio2005.Checked = False AndAlso rdStudio2008.Checked = False Then
                     CommonFunction.ShowExclamation("Bạn cần chọn phiên bản Studio.")
-                    cboInstanceName.Focus()
+                    rdStudio2005.Focus()
                     Return False
                 End If
             Case 2
@@ -207,7 +208,7 @@ Partial Public Class frmMain
             Dim strSubKey As String
 
             For Each strSubKey In arrSubKey
-                If strSubKey = strInstanceName Then
+                If strSubKey.ToUpper = strInstanceName.ToUpper Then
                     Return True
                 End If
             Next
@@ -260,7 +261,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Function PasswordGenerator() As String
+    Friend Shared Function PasswordGenerator() As String
         ' define the set of possible characters that will be used in the password
         Dim sPossibleChars = "ABCDEFGHIJKLMNOPQRSTUVWXYZ" & _
                               "0123456789" & _

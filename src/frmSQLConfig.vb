@@ -59,12 +59,16 @@ Public Class frmSQLConfig
                     For Each value In values
                         ' Only instances whose "MSSQL$" plus value-name service is Running are
                         ' offered. For example, value SQLEXPRESS checks service MSSQL$SQLEXPRESS
-                        ' and adds ".\SQLEXPRESS". A missing service or lookup error counts as not
-                        ' running.
-                        If CheckServicesStart("MSSQL$" & value) = True Then
+                        ' and adds ".\SQLEXPRESS". The default instance, value MSSQLSERVER, runs as
+                        ' service MSSQLSERVER and is reached as ".". A missing service or lookup
+                        ' error counts as not running.
+                        If value = "MSSQLSERVER" Then
+                            If CheckServicesStart(value) Then .Items.Add(".")
+                        ElseIf CheckServicesStart("MSSQL$" & value) = True Then
                             .Items.Add(".\" & value)
                         End If
                     Next
+                    key.Close()
                 End If
             End With
         Catch ex As Exception
@@ -116,10 +120,11 @@ Public Class frmSQLConfig
 
         lvwServices.Sorting = SortOrder.Ascending
         lvwServices.Sort()
-        ' After a rebuild the old selection is gone, so Start and Stop are disabled until a row is
-        ' clicked again.
+        ' After a rebuild the old selection is gone, so Start, Stop and Restart are disabled until a
+        ' row is clicked again.
         cmdStart.Enabled = False
         cmdStop.Enabled = False
+        cmdRestart.Enabled = False
     End Sub
 
     Private Sub lvwServices_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwServices.Click
@@ -288,8 +293,9 @@ Public Class frmSQLConfig
         Try
             LoadConnectionString()
             Dim sqlConstring As SqlConnection = New SqlConnection(strConnectionString)
+            Dim strPassword As String = frmMain.PasswordGenerator()
             Dim sqlCommand As String = "ALTER LOGIN sa ENABLE ;" & vbCrLf
-            sqlCommand = sqlCommand & "ALTER LOGIN sa WITH PASSWORD = '12345678@Abc' UNLOCK, CHECK_POLICY=OFF; " & vbCrLf
+            sqlCommand = sqlCommand & "ALTER LOGIN sa WITH PASSWORD = '" & strPassword.Replace("'", "''") & "' UNLOCK; " & vbCrLf
             Dim oCmd As New SqlCommand(sqlCommand, sqlConstring)
 
             If sqlConstring.State = ConnectionState.Closed Then
@@ -301,7 +307,7 @@ Public Class frmSQLConfig
             sqlDataReader.Close()
             oCmd.Dispose()
             sqlConstring.Dispose()
-            ShowInfomation("Đã Enable tài khoản sa và Pass sa mặc định là: 12345678@Abc")
+            ShowInfomation("Đã Enable tài khoản sa và Pass sa là: " & strPassword)
         Catch ex As Exception
             ShowExclamation(ex.Message)
         End Try

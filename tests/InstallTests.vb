@@ -18,8 +18,9 @@ Public Class InstallTests
             Dim strName As String = w.InstallInstance("DRAMEVIA SME.NET 2021", Function(f) f.rdSQL2014, "SMEDATA")
             Assert.True(File.Exists(Path.Combine(w.Folder, "DRAMEVIA Installer", "SQLEXPR_x64_ENU.exe")))
             Assert.Contains("SQLEXPR_x64_ENU /q" & vbLf, w.Log)
-            Dim setup As Match = Regex.Match(w.Log, "setup /QS /ACTION=Install .*/INSTANCENAME=" & strName & " .*/SECURITYMODE=SQL /SAPWD=(\S+) /TCPENABLED=1")
+            Dim setup As Match = Regex.Match(w.Log, "setup /QS /ACTION=Install .*/INSTANCENAME=" & strName & " .*/SECURITYMODE=SQL /SAPWD=(\S+) /TCPENABLED=1.*")
             Assert.True(setup.Success)
+            Assert.Single(Regex.Matches(setup.Value, "/ERRORREPORTING="))
             Assert.Equal({setup.Groups(1).Value}, w.Messages)
             Assert.Contains("sqlcmd -S ." & strName & " -Q EXEC sp_addlogin 'MISASME2021'", w.LogWith("sqlcmd -S ." & strName))
 
@@ -34,6 +35,24 @@ Public Class InstallTests
             Assert.Equal(strLog, w.Log)
             Assert.True(frm.Visible)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' With no sqlcmd on PATH the instance has no product login, and the user is told.
+    ''' </summary>
+    <Fact>
+    Public Sub SqlInstallReportsLoginToolThatCannotStart()
+        Dim strPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", String.Join(":", strPath.Split(":"c).Where(Function(p) Not p.EndsWith("stubs/out/path"))))
+        Try
+            Using w As New WorkFolder
+                w.InstallInstance("DRAMEVIA SME.NET 2021", Function(f) f.rdSQL2014, "NOTOOL")
+                Assert.Equal(2, w.Messages.Count)
+                Assert.Equal(New ComponentModel.Win32Exception(2).Message, w.Messages(0))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("PATH", strPath)
+        End Try
     End Sub
 
     <Fact>
@@ -65,10 +84,10 @@ Public Class InstallTests
             Assert.False(bClosedAtOnce)
             Assert.True(frm.IsDisposed)
             Assert.Matches("setupsql -S -f1 .*SQLServer2000.SME2000\.iss", w.Log)
-            Assert.Contains("InstanceName=SME2000" & vbCrLf & "[DlgSQLSecurity-0]" & vbCrLf & "LoginMode=2" & vbCrLf & "szPwd='",
-                            File.ReadAllText(Path.Combine(w.Folder, "DRAMEVIA Installer", "SQLServer2000", "SME2000.iss")))
-            Assert.Contains("sc start MSSQL$SME2000", w.LogWith("sc start"))
-            Assert.Contains("osql -E -S .SME2000 -Q EXEC sp_addlogin 'MISASME79'", w.LogWith("osql"))
+            Assert.Contains("InstanceName=SME2000" & vbCrLf & "[DlgSQLSecurity-0]" & vbCrLf & "LoginMode=2" & vbCrLf & "szPwd='", w.Log)
+            Assert.False(File.Exists(Path.Combine(w.Folder, "DRAMEVIA Installer", "SQLServer2000", "SME2000.iss")))
+            Assert.Contains("sc start MSSQL$SME2000" & vbLf & "osql -E -S .SME2000 -Q EXEC sp_addlogin 'MISASME79'", w.LogWith("osql"))
+            Assert.Equal({"Cài đặt thành công."}, w.Messages)
         End Using
     End Sub
 
@@ -77,9 +96,9 @@ Public Class InstallTests
         Using w As New WorkFolder
             Dim strName As String = w.InstallInstance("DRAMEVIA SME 7.9", Function(f) f.rdMSDE, "SME79")
             Assert.Contains("ExtractFile ", w.Log)
-            Assert.Matches("setup /qb InstanceName=" & strName & " DisableNetworkProtocols=0 .*SAPWD=\S+", w.Log)
-            Assert.Contains("sc start MSSQL$" & strName, w.LogWith("sc start"))
-            Assert.Contains("osql -E -S ." & strName & " -Q EXEC sp_addlogin 'MISASME79'", w.LogWith("osql"))
+            ' sc has started the service before osql runs, so the sa password window shows.
+            Assert.Matches("setup /qb InstanceName=" & strName & " DisableNetworkProtocols=0 .*SAPWD=" & Regex.Escape(Assert.Single(w.Messages)) & vbLf, w.Log)
+            Assert.Contains("sc start MSSQL$" & strName & vbLf & "osql -E -S ." & strName & " -Q EXEC sp_addlogin 'MISASME79'", w.LogWith("osql"))
         End Using
     End Sub
 

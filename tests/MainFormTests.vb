@@ -1,4 +1,5 @@
 Imports Microsoft.Win32
+Imports System.Reflection
 
 Public Class MainFormTests
 
@@ -31,6 +32,25 @@ Public Class MainFormTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' On a machine named like its user, Yes to the warning closes the window before any install.
+    ''' </summary>
+    <Fact>
+    Public Sub InstallStopsWhenUserRenamesMachineNamedLikeUser()
+        Using w As New WorkFolder With {.Answer = DialogResult.Yes}
+            Dim frm = WorkFolder.OpenMain()
+            Dim info = GetType(frmMain).GetField("_Info", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
+            GetType(InformationClass).GetField("_OSUserName", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(info, Environment.MachineName)
+            frm.lstProduct.SelectedItem = "DRAMEVIA SME.NET 2021"
+            frm.rdSQL2014.Checked = True
+            frm.cboInstanceName.Text = "RENAME"
+            frm.btnInstall.PerformClick()
+            Assert.StartsWith("- Hiện tại Tên máy tính là: ", Assert.Single(w.Messages))
+            Assert.True(frm.IsDisposed)
+            Assert.False(Directory.Exists(Path.Combine(w.Folder, "DRAMEVIA Installer")))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub InstallRefusesMissingChoiceOnStudioDotnetAndProgramTabs()
         Using w As New WorkFolder
@@ -54,6 +74,18 @@ Public Class MainFormTests
             Assert.All(controls, Sub(c) Assert.False(c.Enabled))
             frm.lstProduct.SelectedIndex = 0
             Assert.All(controls, Sub(c) Assert.True(c.Enabled))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Sql2014SetupFileFollowsArchitectureAfterSql2008WasChosen()
+        Using w As New WorkFolder
+            Dim frm = WorkFolder.OpenMain()
+            frm.lstProduct.SelectedIndex = 0
+            frm.rdSQL2008.Checked = True
+            frm.rdSQL2014.Checked = True
+            frm.rdSQL1x86.Checked = True
+            Assert.EndsWith("\SQLEXPR_x86_ENU.exe", frm.txtSetupFile.Text)
         End Using
     End Sub
 

@@ -1,3 +1,6 @@
+Imports System.Text.RegularExpressions
+Imports Microsoft.Win32
+
 ''' <summary>
 ''' SQL Config's buttons against the SQL Server stand-in on localhost,14330, with a Kerberos login.
 ''' </summary>
@@ -43,7 +46,11 @@ Public Class SqlConfigTests
             Dim strService As String = "MSSQL$" & strName
             Assert.Equal({"SQL Server (" & strName & ")", strService, "Running", "Win32OwnProcess"}, ClickService(config, strService))
             Assert.Contains(".\" & strName, ServerList(config))
+            ' After Refresh no row is selected, and Restart does nothing.
+            config.cmdRefresh.PerformClick()
+            config.cmdRestart.PerformClick()
 
+            ClickService(config, strService)
             Assert.False(config.cmdStart.Enabled)
             config.cmdStop.PerformClick()
             Assert.Equal("Stopped", ClickService(config, strService)(2))
@@ -93,14 +100,33 @@ Public Class SqlConfigTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Each Enable gives sa a new generated password, the one the server gets.
+    ''' </summary>
     <Fact>
-    Public Sub SaEnabledAndPasswordSet()
+    Public Sub SaEnabledWithGeneratedPasswordAndPasswordSet()
         Using w As New WorkFolder
             Dim config = OpenConfig(w, "localhost,14330")
             config.btnEnableSA.PerformClick()
+            config.btnEnableSA.PerformClick()
             config.txtPassSA.Text = "Pa'ss word"
             config.btnSetPassSA.PerformClick()
-            Assert.Equal({"Đã Enable tài khoản sa và Pass sa mặc định là: 12345678@Abc", "Đã đặt mật khẩu cho tài khoản sa là: Pa'ss word"}, w.Messages)
+            Dim passwords As String() = w.Messages.Take(2).Select(Function(m) Regex.Match(m, "^Đã Enable tài khoản sa và Pass sa là: (.{12})$").Groups(1).Value).ToArray()
+            Assert.NotEqual(passwords(0), passwords(1))
+            Assert.Contains("ALTER LOGIN sa WITH PASSWORD = '" & passwords(1).Replace("'", "''") & "' UNLOCK;",
+                            File.ReadAllText(Path.Combine(WorkFolder.UpdateServerFolder, "..", "sqlserver.log")))
+            Assert.Equal("Đã đặt mật khẩu cho tài khoản sa là: Pa'ss word", w.Messages(2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RunningDefaultInstanceOfferedAsLocalServer()
+        Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Microsoft SQL Server\Instance Names\SQL")
+            key.SetValue("MSSQLSERVER", "MSSQL.MSSQLSERVER")
+        End Using
+        File.AppendAllText(Environment.GetEnvironmentVariable("STANDIN_SERVICES"), "MSSQLSERVER" & vbTab & "SQL Server (MSSQLSERVER)" & vbTab & "Running" & vbLf)
+        Using w As New WorkFolder
+            Assert.Contains(".", ServerList(OpenConfig(w, "")))
         End Using
     End Sub
 

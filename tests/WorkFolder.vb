@@ -9,6 +9,8 @@ Public Class WorkFolder
 
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "dramevia_" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Messages As New List(Of String)
+    ''' <summary>The button that answers the program's message boxes.</summary>
+    Public Answer As DialogResult = DialogResult.OK
     Private ReadOnly oldFolder As String = Environment.CurrentDirectory
     Private WithEvents boxTimer As New Timer With {.Interval = 100}
 
@@ -63,7 +65,7 @@ Public Class WorkFolder
     Private Sub boxTimer_Tick(sender As Object, e As EventArgs) Handles boxTimer.Tick
         For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
             Messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-            box.DialogResult = DialogResult.OK
+            box.DialogResult = Answer
         Next
         For Each frm As frmPassword In Application.OpenForms.OfType(Of frmPassword).Where(Function(f) f.Visible).ToList()
             Messages.Add(frm.txtPassword.Text)

@@ -1,7 +1,8 @@
 ' Stand-in for the Windows programs that DRAMEVIA Installer starts: the SQL Server, SQL Studio
 ' and .NET setups, PsExec, ExtractFile, certutil, sc, osql, sqlcmd, and the document opener
 ' (xdg-open). It acts by its own file name, or by STANDIN_NAME where a PATH script starts it.
-' Each call is logged as "<name> <arguments>" to STANDIN_LOG (default: /tmp/dramevia-standin.log).
+' Each call is logged as "<name> <arguments>", with its -f1 answer file, to STANDIN_LOG (default:
+' /tmp/dramevia-standin.log).
 ' SQL setups and sc act on the services of the System.ServiceProcess stand-in (STANDIN_SERVICES).
 Imports System.ServiceProcess
 Imports System.Text.RegularExpressions
@@ -19,6 +20,9 @@ Module Program
         Dim strLog As String = Environment.GetEnvironmentVariable("STANDIN_LOG")
         If String.IsNullOrEmpty(strLog) Then strLog = "/tmp/dramevia-standin.log"
         File.AppendAllText(strLog, strName & " " & String.Join(" ", args) & vbLf)
+        ' An answer file given after -f1 is logged with the call, as the installer removes it.
+        Dim iAnswerFile As Integer = Array.IndexOf(args, "-f1")
+        If iAnswerFile >= 0 Then File.AppendAllText(strLog, File.ReadAllText(args(iAnswerFile + 1)))
 
         Select Case strName.ToLowerInvariant()
             Case "extractfile"
