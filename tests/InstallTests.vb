@@ -98,7 +98,7 @@ Public Class InstallTests
             Assert.Contains("ExtractFile ", w.Log)
             ' sc has started the service before osql runs, so the sa password window shows.
             Assert.Matches("setup /qb InstanceName=" & strName & " DisableNetworkProtocols=0 .*SAPWD=" & Regex.Escape(Assert.Single(w.Messages)) & vbLf, w.Log)
-            Assert.Contains("sc start MSSQL$" & strName & vbLf & "osql -E -S ." & strName & " -Q EXEC sp_addlogin 'MISASME79'", w.LogWith("osql"))
+            Assert.Contains("sc start MSSQL$" & strName & vbLf & "osql -E -S ." & strName & " -Q EXEC sp_addlogin 'MISASME79'", w.LogWith("osql -E -S ." & strName))
         End Using
     End Sub
 
