@@ -215,8 +215,8 @@ Partial Public Class frmMain
         Me.Text = Me.Text & " " & System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString()
 
         strUpdateDirectoty = System.Environment.CurrentDirectory & "\DRAMEVIA Installer"
-        Dim strUpdateDirectoty2 As String = System.Environment.CurrentDirectory & "\Update" & Microsoft.VisualBasic.DateAndTime.Now.ToString("yyyyMMdd")
-        If System.IO.Directory.Exists(strUpdateDirectoty2) Then System.IO.Directory.Delete(strUpdateDirectoty2, True)
+        Dim strUpdateFolder As String = System.Environment.CurrentDirectory & "\Update" & Microsoft.VisualBasic.DateAndTime.Now.ToString("yyyyMMdd")
+        If System.IO.Directory.Exists(strUpdateFolder) Then System.IO.Directory.Delete(strUpdateFolder, True)
         If is64BitOperatingSystem Then
 
             rdSQL1x64.Checked = True
@@ -248,7 +248,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Public Sub DownloadFileAsync(ByVal URL As String, ByVal targetFolder As String)
+    Public Sub DownloadFileAsync(ByVal URL As String, ByVal targetFile As String)
         Try
             If CheckInternetConnection() Then
                 Dim WebClient As New WebClient()
@@ -259,7 +259,7 @@ Partial Public Class frmMain
                 AddHandler WebClient.DownloadFileCompleted, AddressOf DownloadCompleted
                 AddHandler WebClient.DownloadProgressChanged, AddressOf ProgressChanged
                 lblDownload.Visible = True
-                WebClient.DownloadFileAsync(New Uri(URL), targetFolder
+                WebClient.DownloadFileAsync(New Uri(URL), targetFile
                 )
             Else
                 ShowExclamation("Không kết nối được server download, vui lòng kiểm tra lại.")
@@ -271,14 +271,14 @@ Partial Public Class frmMain
 
     End Sub
 
-    Public Sub DownloadFile(ByVal URL As String, ByVal targetFolder As String)
+    Public Sub DownloadFile(ByVal URL As String, ByVal targetFile As String)
         Try
             If CheckInternetConnection() Then
                 Dim WebClient As New WebClient()
                 Dim proxy As IWebProxy = WebRequest.DefaultWebProxy()
                 proxy.Credentials = System.Net.CredentialCache.DefaultNetworkCredentials
                 WebClient.Proxy = proxy
-                WebClient.DownloadFile(New Uri(URL), targetFolder)
+                WebClient.DownloadFile(New Uri(URL), targetFile)
             Else
                 ShowExclamation("Không kết nối được Internet, vui lòng kiểm tra lại.")
             End If
@@ -413,8 +413,7 @@ Partial Public Class frmMain
 
 #End Region
     Public Sub ExtractFile(ByVal strFile As String)
-        Dim strFile2 As String = strFile
-        If Not System.IO.Directory.Exists(strFile2.Split("."c)(0)) Then
+        If Not System.IO.Directory.Exists(strFile.Split("."c)(0)) Then
             CommonFunction.DownloadFile(strUrlUpdate & "/LiveUpdate/Ionic.Zip.dll", strUpdateDirectoty & "\Ionic.Zip.dll", True)
             CommonFunction.DownloadFile(strUrlUpdate & "/LiveUpdate/ExtractFile.exe", strUpdateDirectoty & "\ExtractFile.exe", True)
             Dim start As New ProcessStartInfo

@@ -15,9 +15,8 @@ Partial Public Class frmMain
     Private Sub InstallSQL()
         ' Nothing in this method runs unless the prerequisites step succeeds, and on failure even
         ' the running label is left untouched.
-        Dim result As Boolean = SetupPrerequisites()
         Dim strInstallCommand As String
-        If result Then
+        If SetupPrerequisites() Then
             ' The instance name is pasted unquoted into the setup command, into the sqlcmd/osql
             ' server name and into the service name MSSQL$<name>. Only letters, digits,
             ' underscore, $ and # get through, so a space or quote cannot split any of those
@@ -380,9 +379,9 @@ Partial Public Class frmMain
                         If eSQLVersion = SQLVersion.MSDE Then
                             ' The tool follows eSQLVersion, so strAddUser must use that tool's
                             ' syntax. The MSDE cases carry -E for osql.
-                            Dim ExeProcess As Process = Process.Start("osql", strAddUser)
+                            Process.Start("osql", strAddUser)
                         Else
-                            Dim ExeProcess As Process = Process.Start("sqlcmd", strAddUser)
+                            Process.Start("sqlcmd", strAddUser)
                         End If
                     Catch ex As Exception
                         CommonFunction.ShowExclamation(ex.Message)

@@ -89,22 +89,22 @@ Partial Public Class frmMain
                 writer.Close()
                 If eSQLVersion = SQLVersion.SQL2000 Then
                     If chkSQLRunWithSystem.Checked Then
-                        Dim DRAMEVIAFolder As String = System.Environment.CurrentDirectory & "\DRAMEVIA Installer\PsExec.exe"
+                        Dim strPsExec As String = System.Environment.CurrentDirectory & "\DRAMEVIA Installer\PsExec.exe"
                         ' PsExec "-s -i" runs setup under the System account in the interactive
                         ' session. WaitForExit blocks the worker until setup ends, so
                         ' RunWorkerCompleted follows the actual install rather than the launch.
-                        System.Diagnostics.Process.Start(DRAMEVIAFolder, " -s -i """ & txtSetupFile.Text & """ -S -f1 """ & fileSetup & """").WaitForExit()
+                        System.Diagnostics.Process.Start(strPsExec, " -s -i """ & txtSetupFile.Text & """ -S -f1 """ & fileSetup & """").WaitForExit()
                     Else
                         System.Diagnostics.Process.Start(txtSetupFile.Text, "-S -f1 """ & fileSetup & """").WaitForExit()
                     End If
                 ElseIf eSQLVersion = SQLVersion.SQL2000SP4 Then
                     ' SP4 runs setupsql.exe from the update folder, not the path in txtSetupFile.
-                    Dim UrlPath = strUpdateDirectoty & "\SQL2KSP4\x86\setup\setupsql.exe"
+                    Dim strSetupPath = strUpdateDirectoty & "\SQL2KSP4\x86\setup\setupsql.exe"
                     If chkSQLRunWithSystem.Checked Then
-                        Dim DRAMEVIAFolder As String = System.Environment.CurrentDirectory & "\DRAMEVIA Installer\PsExec.exe"
-                        System.Diagnostics.Process.Start(DRAMEVIAFolder, " -s -i """ & UrlPath & """ -S -f1 """ & fileSetup & """").WaitForExit()
+                        Dim strPsExec As String = System.Environment.CurrentDirectory & "\DRAMEVIA Installer\PsExec.exe"
+                        System.Diagnostics.Process.Start(strPsExec, " -s -i """ & strSetupPath & """ -S -f1 """ & fileSetup & """").WaitForExit()
                     Else
-                        System.Diagnostics.Process.Start(UrlPath, "-S -f1 """ & fileSetup & """").WaitForExit()
+                        System.Diagnostics.Process.Start(strSetupPath, "-S -f1 """ & fileSetup & """").WaitForExit()
                     End If
                 End If
                 ' The answer file holds the sa password, so it is removed once setup has run.

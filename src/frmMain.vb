@@ -229,8 +229,7 @@ Partial Public Class frmMain
 
     Private Sub InstallDotnet()
         Try
-            Dim check_SetupPrerequisites = SetupPrerequisites()
-            If check_SetupPrerequisites Then
+            If SetupPrerequisites() Then
                 Dim strDotnetFile = txtDotnetFile.Text
                 ' For Dotnet 3.5 on any Windows version other than Other, the bundled setup.bat is
                 ' run in place of the chosen file.
@@ -274,15 +273,15 @@ Partial Public Class frmMain
         Dim sPassword(11) As Char
 
         ' randomly select 12 characters for the password
-        Dim ciphar As Integer
+        Dim iCharIndex As Integer
         Dim rgen As RandomNumberGenerator = RandomNumberGenerator.Create()
         Dim randomBytes(3) As Byte
         For i As Integer = 0 To 11
             rgen.GetBytes(randomBytes)
             ' Four random bytes become an unsigned integer, which is reduced to an index from 0 to
             ' 90. For example, 100 Mod 91 = 9 selects "J".
-            ciphar = CInt(BitConverter.ToUInt32(randomBytes, 0) Mod CUInt(iMaxChars))
-            sPassword(i) = sPossibleChars(ciphar)
+            iCharIndex = CInt(BitConverter.ToUInt32(randomBytes, 0) Mod CUInt(iMaxChars))
+            sPassword(i) = sPossibleChars(iCharIndex)
         Next
 
         Return New String(sPassword)
