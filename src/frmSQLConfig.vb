@@ -15,9 +15,9 @@ Public Class frmSQLConfig
     Const mscEndingQuerySign As String = "DRAMEVIA_ending_query_sign"
     Const mscSQLHeader As String = "[HEADER]"
     Private strServer As String = String.Empty
-    Public txtSQLServiceName1 As String
-    Public txtSQLServiceName2 As String
-    Public txtSQLServiceName3 As String
+    Public strSQLServiceName1 As String
+    Public strSQLServiceName2 As String
+    Public strSQLServiceName3 As String
     Public _Info As InformationClass
 
     'Set string connectionString
@@ -88,7 +88,6 @@ Public Class frmSQLConfig
     End Sub
     'Services
     Sub ServiceSQL()
-        Dim myControllerStatus As Integer
         Dim service As System.ServiceProcess.ServiceController
         Dim services() As System.ServiceProcess.ServiceController
         Dim NewItem As ListViewItem
@@ -100,9 +99,9 @@ Public Class frmSQLConfig
                 ' Contains is case-sensitive, so the filter terms are upper-cased and service
                 ' names are compared as they are. When the box is unchecked all three terms are
                 ' "", and Contains("") is True, so every service on the machine is listed.
-                If (service.ServiceName.Contains(txtSQLServiceName1.ToUpper) Or _
-                    service.ServiceName.Contains(txtSQLServiceName2.ToUpper) Or _
-                    service.ServiceName.Contains(txtSQLServiceName3.ToUpper)) Then
+                If (service.ServiceName.Contains(strSQLServiceName1.ToUpper) Or _
+                    service.ServiceName.Contains(strSQLServiceName2.ToUpper) Or _
+                    service.ServiceName.Contains(strSQLServiceName3.ToUpper)) Then
 
                     NewItem = lvwServices.Items.Add(service.DisplayName)
                     ' SubItems(1) holds the service name and SubItems(2) the status text. The
@@ -256,18 +255,18 @@ Public Class frmSQLConfig
         End If
         Try
             LoadConnectionString()
-            Dim sqlConstring As SqlConnection = New SqlConnection(strConnectionString)
+            Dim sqlConnection As SqlConnection = New SqlConnection(strConnectionString)
 
-            Dim sqlComment As String = "USE master" & vbCrLf
-            sqlComment = sqlComment & "EXEC master.dbo.xp_instance_regwrite N'HKEY_LOCAL_MACHINE', " & vbCrLf
+            Dim strQuery As String = "USE master" & vbCrLf
+            strQuery = strQuery & "EXEC master.dbo.xp_instance_regwrite N'HKEY_LOCAL_MACHINE', " & vbCrLf
             ' xp_instance_regwrite maps this generic MSSQLServer path onto the selected instance's
             ' own registry key. LoginMode 2 is the value the check below reports as Windows and
             ' SQL Server Authentication. The service must be restarted before it takes effect.
-            sqlComment = sqlComment & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer', N'LoginMode', REG_DWORD, 2" & vbCrLf
-            Dim oCmd As New SqlCommand(sqlComment, sqlConstring)
+            strQuery = strQuery & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer', N'LoginMode', REG_DWORD, 2" & vbCrLf
+            Dim oCmd As New SqlCommand(strQuery, sqlConnection)
 
-            If sqlConstring.State = ConnectionState.Closed Then
-                sqlConstring.Open()
+            If sqlConnection.State = ConnectionState.Closed Then
+                sqlConnection.Open()
             End If
 
             Dim sqlDataReader As SqlDataReader
@@ -276,7 +275,7 @@ Public Class frmSQLConfig
             sqlDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
             sqlDataReader.Close()
             oCmd.Dispose()
-            sqlConstring.Dispose()
+            sqlConnection.Dispose()
             ShowInfomation("Đã Set về chế độ SQL Authentication Mode")
         Catch ex As Exception
             ShowExclamation(ex.Message)
@@ -292,21 +291,21 @@ Public Class frmSQLConfig
         End If
         Try
             LoadConnectionString()
-            Dim sqlConstring As SqlConnection = New SqlConnection(strConnectionString)
+            Dim sqlConnection As SqlConnection = New SqlConnection(strConnectionString)
             Dim strPassword As String = frmMain.PasswordGenerator()
-            Dim sqlCommand As String = "ALTER LOGIN sa ENABLE ;" & vbCrLf
-            sqlCommand = sqlCommand & "ALTER LOGIN sa WITH PASSWORD = '" & strPassword.Replace("'", "''") & "' UNLOCK; " & vbCrLf
-            Dim oCmd As New SqlCommand(sqlCommand, sqlConstring)
+            Dim strQuery As String = "ALTER LOGIN sa ENABLE ;" & vbCrLf
+            strQuery = strQuery & "ALTER LOGIN sa WITH PASSWORD = '" & strPassword.Replace("'", "''") & "' UNLOCK; " & vbCrLf
+            Dim oCmd As New SqlCommand(strQuery, sqlConnection)
 
-            If sqlConstring.State = ConnectionState.Closed Then
-                sqlConstring.Open()
+            If sqlConnection.State = ConnectionState.Closed Then
+                sqlConnection.Open()
             End If
 
             Dim sqlDataReader As SqlDataReader
             sqlDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
             sqlDataReader.Close()
             oCmd.Dispose()
-            sqlConstring.Dispose()
+            sqlConnection.Dispose()
             ShowInfomation("Đã Enable tài khoản sa và Pass sa là: " & strPassword)
         Catch ex As Exception
             ShowExclamation(ex.Message)
@@ -323,21 +322,21 @@ Public Class frmSQLConfig
         If txtPassSA.Text.Trim.ToString <> "" Then
             Try
                 LoadConnectionString()
-                Dim sqlConstring As SqlConnection = New SqlConnection(strConnectionString)
+                Dim sqlConnection As SqlConnection = New SqlConnection(strConnectionString)
                 ' Single quotes are doubled so the text stays inside the T-SQL literal. For
                 ' example, ab'c becomes 'ab''c'.
-                Dim sqlComment As String = "ALTER LOGIN sa WITH PASSWORD = '" & txtPassSA.Text.Trim.Replace("'", "''") & "' UNLOCK, CHECK_POLICY=OFF; " & vbCrLf
-                Dim oCmd As New SqlCommand(sqlComment, sqlConstring)
+                Dim strQuery As String = "ALTER LOGIN sa WITH PASSWORD = '" & txtPassSA.Text.Trim.Replace("'", "''") & "' UNLOCK, CHECK_POLICY=OFF; " & vbCrLf
+                Dim oCmd As New SqlCommand(strQuery, sqlConnection)
 
-                If sqlConstring.State = ConnectionState.Closed Then
-                    sqlConstring.Open()
+                If sqlConnection.State = ConnectionState.Closed Then
+                    sqlConnection.Open()
                 End If
 
                 Dim sqlDataReader As SqlDataReader
                 sqlDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
                 sqlDataReader.Close()
                 oCmd.Dispose()
-                sqlConstring.Dispose()
+                sqlConnection.Dispose()
                 ShowInfomation("Đã đặt mật khẩu cho tài khoản sa là: " & txtPassSA.Text.Trim)
             Catch ex As Exception
                 ShowExclamation(ex.Message)
@@ -358,24 +357,24 @@ Public Class frmSQLConfig
         End If
         Try
             LoadConnectionString()
-            Dim sqlConstring As SqlConnection = New SqlConnection(strConnectionString)
-            Dim sqlComment As String = "USE master" & vbCrLf
-            sqlComment = sqlComment & "EXEC master.dbo.xp_instance_regwrite " & vbCrLf
-            sqlComment = sqlComment & "N'HKEY_LOCAL_MACHINE'," & vbCrLf
-            sqlComment = sqlComment & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp'," & vbCrLf
-            sqlComment = sqlComment & "N'Enabled'," & vbCrLf
-            sqlComment = sqlComment & "REG_DWORD," & vbCrLf
-            sqlComment = sqlComment & "1" & vbCrLf
-            Dim oCmd As New SqlCommand(sqlComment, sqlConstring)
+            Dim sqlConnection As SqlConnection = New SqlConnection(strConnectionString)
+            Dim strQuery As String = "USE master" & vbCrLf
+            strQuery = strQuery & "EXEC master.dbo.xp_instance_regwrite " & vbCrLf
+            strQuery = strQuery & "N'HKEY_LOCAL_MACHINE'," & vbCrLf
+            strQuery = strQuery & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp'," & vbCrLf
+            strQuery = strQuery & "N'Enabled'," & vbCrLf
+            strQuery = strQuery & "REG_DWORD," & vbCrLf
+            strQuery = strQuery & "1" & vbCrLf
+            Dim oCmd As New SqlCommand(strQuery, sqlConnection)
 
-            If sqlConstring.State = ConnectionState.Closed Then
-                sqlConstring.Open()
+            If sqlConnection.State = ConnectionState.Closed Then
+                sqlConnection.Open()
             End If
             Dim sqlDataReader As SqlDataReader
             sqlDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
             sqlDataReader.Close()
             oCmd.Dispose()
-            sqlConstring.Dispose()
+            sqlConnection.Dispose()
             ShowInfomation("Đã Enable TCP SQL")
         Catch ex As Exception
             ShowExclamation(ex.Message)
@@ -392,28 +391,28 @@ Public Class frmSQLConfig
         If txtPortDynamicSQL.Text.Trim.ToString <> "" Then
             Try
                 LoadConnectionString()
-                Dim sqlConstring As SqlConnection = New SqlConnection(strConnectionString)
-                Dim sqlComment As String = "DECLARE @portNo   NVARCHAR(10)" & vbCrLf
+                Dim sqlConnection As SqlConnection = New SqlConnection(strConnectionString)
+                Dim strQuery As String = "DECLARE @portNo   NVARCHAR(10)" & vbCrLf
                 ' Convert.ToInt32 throws on non-numeric text, and the Catch shows it, so only a
                 ' plain integer reaches the batch. For example, " 01433 " becomes 1433. SQL Server
                 ' then converts it to NVARCHAR(10) for the REG_SZ value.
-                sqlComment = sqlComment & "SET @portNo = " & Convert.ToInt32(txtPortDynamicSQL.Text.Trim).ToString() & vbCrLf
-                sqlComment = sqlComment & "EXEC master.dbo.xp_instance_regwrite" & vbCrLf
-                sqlComment = sqlComment & "N'HKEY_LOCAL_MACHINE'," & vbCrLf
-                sqlComment = sqlComment & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp\IpAll'," & vbCrLf
-                sqlComment = sqlComment & "N'TcpDynamicPorts'," & vbCrLf
-                sqlComment = sqlComment & "REG_SZ," & vbCrLf
-                sqlComment = sqlComment & "@portNo" & vbCrLf
-                Dim oCmd As New SqlCommand(sqlComment, sqlConstring)
+                strQuery = strQuery & "SET @portNo = " & Convert.ToInt32(txtPortDynamicSQL.Text.Trim).ToString() & vbCrLf
+                strQuery = strQuery & "EXEC master.dbo.xp_instance_regwrite" & vbCrLf
+                strQuery = strQuery & "N'HKEY_LOCAL_MACHINE'," & vbCrLf
+                strQuery = strQuery & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp\IpAll'," & vbCrLf
+                strQuery = strQuery & "N'TcpDynamicPorts'," & vbCrLf
+                strQuery = strQuery & "REG_SZ," & vbCrLf
+                strQuery = strQuery & "@portNo" & vbCrLf
+                Dim oCmd As New SqlCommand(strQuery, sqlConnection)
 
-                If sqlConstring.State = ConnectionState.Closed Then
-                    sqlConstring.Open()
+                If sqlConnection.State = ConnectionState.Closed Then
+                    sqlConnection.Open()
                 End If
                 Dim sqlDataReader As SqlDataReader
                 sqlDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
                 sqlDataReader.Close()
                 oCmd.Dispose()
-                sqlConstring.Dispose()
+                sqlConnection.Dispose()
                 ShowInfomation("Đã Set TCP Port Dynamic SQL: " & txtPortDynamicSQL.Text.Trim)
             Catch ex As Exception
                 ShowExclamation(ex.Message)
@@ -437,24 +436,24 @@ Public Class frmSQLConfig
         If Integer.TryParse(txtPortStaticSQL.Text.Trim, intPortStatic) AndAlso intPortStatic > 0 Then
             Try
                 LoadConnectionString()
-                Dim sqlConstring As SqlConnection = New SqlConnection(strConnectionString)
-                Dim sqlComment As String = "DECLARE @portNo   NVARCHAR(10)" & vbCrLf
-                sqlComment = sqlComment & "SET @portNo = " & Convert.ToInt32(txtPortStaticSQL.Text.Trim()).ToString() & vbCrLf
-                sqlComment = sqlComment & "EXEC master.dbo.xp_instance_regwrite" & vbCrLf
-                sqlComment = sqlComment & "N'HKEY_LOCAL_MACHINE'," & vbCrLf
-                sqlComment = sqlComment & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp\IpAll'," & vbCrLf
-                sqlComment = sqlComment & "N'TcpPort'," & vbCrLf
-                sqlComment = sqlComment & "REG_SZ," & vbCrLf
-                sqlComment = sqlComment & "@portNo" & vbCrLf
-                Dim oCmd As New SqlCommand(sqlComment, sqlConstring)
-                If sqlConstring.State = ConnectionState.Closed Then
-                    sqlConstring.Open()
+                Dim sqlConnection As SqlConnection = New SqlConnection(strConnectionString)
+                Dim strQuery As String = "DECLARE @portNo   NVARCHAR(10)" & vbCrLf
+                strQuery = strQuery & "SET @portNo = " & Convert.ToInt32(txtPortStaticSQL.Text.Trim()).ToString() & vbCrLf
+                strQuery = strQuery & "EXEC master.dbo.xp_instance_regwrite" & vbCrLf
+                strQuery = strQuery & "N'HKEY_LOCAL_MACHINE'," & vbCrLf
+                strQuery = strQuery & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp\IpAll'," & vbCrLf
+                strQuery = strQuery & "N'TcpPort'," & vbCrLf
+                strQuery = strQuery & "REG_SZ," & vbCrLf
+                strQuery = strQuery & "@portNo" & vbCrLf
+                Dim oCmd As New SqlCommand(strQuery, sqlConnection)
+                If sqlConnection.State = ConnectionState.Closed Then
+                    sqlConnection.Open()
                 End If
                 Dim sqlDataReader As SqlDataReader
                 sqlDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
                 sqlDataReader.Close()
                 oCmd.Dispose()
-                sqlConstring.Dispose()
+                sqlConnection.Dispose()
                 ShowInfomation("Đã Set TCP Port Static SQL: " & txtPortStaticSQL.Text.Trim)
             Catch ex As Exception
                 ShowExclamation(ex.Message)
@@ -471,28 +470,28 @@ Public Class frmSQLConfig
         End If
         Try
             LoadConnectionString()
-            Dim sqlConstring As SqlConnection = New SqlConnection(strConnectionString)
-            Dim sqlComment As String = "DECLARE       @portNo   NVARCHAR(10)" & vbCrLf
+            Dim sqlConnection As SqlConnection = New SqlConnection(strConnectionString)
+            Dim strQuery As String = "DECLARE       @portNo   NVARCHAR(10)" & vbCrLf
             ' Writing an empty string to TcpPort removes the static port. TcpDynamicPorts is left
             ' as it is.
-            sqlComment = sqlComment & "SET @portNo = '' " & vbCrLf
-            sqlComment = sqlComment & "EXEC master.dbo.xp_instance_regwrite" & vbCrLf
-            sqlComment = sqlComment & "N'HKEY_LOCAL_MACHINE'," & vbCrLf
-            sqlComment = sqlComment & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp\IpAll'," & vbCrLf
-            sqlComment = sqlComment & "N'TcpPort'," & vbCrLf
-            sqlComment = sqlComment & "REG_SZ," & vbCrLf
-            sqlComment = sqlComment & "@portNo" & vbCrLf
-            Dim oCmd As New SqlCommand(sqlComment, sqlConstring)
+            strQuery = strQuery & "SET @portNo = '' " & vbCrLf
+            strQuery = strQuery & "EXEC master.dbo.xp_instance_regwrite" & vbCrLf
+            strQuery = strQuery & "N'HKEY_LOCAL_MACHINE'," & vbCrLf
+            strQuery = strQuery & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp\IpAll'," & vbCrLf
+            strQuery = strQuery & "N'TcpPort'," & vbCrLf
+            strQuery = strQuery & "REG_SZ," & vbCrLf
+            strQuery = strQuery & "@portNo" & vbCrLf
+            Dim oCmd As New SqlCommand(strQuery, sqlConnection)
 
-            If sqlConstring.State = ConnectionState.Closed Then
-                sqlConstring.Open()
+            If sqlConnection.State = ConnectionState.Closed Then
+                sqlConnection.Open()
             End If
 
             Dim sqlDataReader As SqlDataReader
             sqlDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
             sqlDataReader.Close()
             oCmd.Dispose()
-            sqlConstring.Dispose()
+            sqlConnection.Dispose()
             ShowInfomation("Đã Clear TCP Port Static SQL")
         Catch ex As Exception
             ShowExclamation(ex.Message)
@@ -513,19 +512,19 @@ Public Class frmSQLConfig
 
 
             ' Check Port Dynamic
-            Dim sqlConstringPortDynamicSQL As SqlConnection = New SqlConnection(strConnectionString)
-            Dim sqlCommentPortDynamicSQL As String = "DECLARE  @portNo   NVARCHAR(10)" & vbCrLf
-            sqlCommentPortDynamicSQL = sqlCommentPortDynamicSQL & "EXEC   master.dbo.xp_instance_regread" & vbCrLf
-            sqlCommentPortDynamicSQL = sqlCommentPortDynamicSQL & "@rootkey = N'HKEY_LOCAL_MACHINE'," & vbCrLf
-            sqlCommentPortDynamicSQL = sqlCommentPortDynamicSQL & "@key = N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp\IpAll'," & vbCrLf
-            sqlCommentPortDynamicSQL = sqlCommentPortDynamicSQL & "@value_name = N'TcpDynamicPorts'," & vbCrLf
+            Dim sqlConnectionPortDynamicSQL As SqlConnection = New SqlConnection(strConnectionString)
+            Dim strQueryPortDynamicSQL As String = "DECLARE  @portNo   NVARCHAR(10)" & vbCrLf
+            strQueryPortDynamicSQL = strQueryPortDynamicSQL & "EXEC   master.dbo.xp_instance_regread" & vbCrLf
+            strQueryPortDynamicSQL = strQueryPortDynamicSQL & "@rootkey = N'HKEY_LOCAL_MACHINE'," & vbCrLf
+            strQueryPortDynamicSQL = strQueryPortDynamicSQL & "@key = N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp\IpAll'," & vbCrLf
+            strQueryPortDynamicSQL = strQueryPortDynamicSQL & "@value_name = N'TcpDynamicPorts'," & vbCrLf
             ' The OUTPUT variable is NVARCHAR(10), so a longer registry value is cut to 10
             ' characters.
-            sqlCommentPortDynamicSQL = sqlCommentPortDynamicSQL & "@value = @portNo OUTPUT" & vbCrLf
-            sqlCommentPortDynamicSQL = sqlCommentPortDynamicSQL & "SELECT @portNo AS DynamicPort " & vbCrLf
-            Dim oCmdPortDynamicSQL As New SqlCommand(sqlCommentPortDynamicSQL, sqlConstringPortDynamicSQL)
-            If sqlConstringPortDynamicSQL.State = ConnectionState.Closed Then
-                sqlConstringPortDynamicSQL.Open()
+            strQueryPortDynamicSQL = strQueryPortDynamicSQL & "@value = @portNo OUTPUT" & vbCrLf
+            strQueryPortDynamicSQL = strQueryPortDynamicSQL & "SELECT @portNo AS DynamicPort " & vbCrLf
+            Dim oCmdPortDynamicSQL As New SqlCommand(strQueryPortDynamicSQL, sqlConnectionPortDynamicSQL)
+            If sqlConnectionPortDynamicSQL.State = ConnectionState.Closed Then
+                sqlConnectionPortDynamicSQL.Open()
             End If
             Dim sqlDataReaderPortDynamicSQL As SqlDataReader
             sqlDataReaderPortDynamicSQL = oCmdPortDynamicSQL.ExecuteReader(CommandBehavior.CloseConnection)
@@ -537,21 +536,21 @@ Public Class frmSQLConfig
             Loop
             sqlDataReaderPortDynamicSQL.Close()
             oCmdPortDynamicSQL.Dispose()
-            sqlConstringPortDynamicSQL.Dispose()
+            sqlConnectionPortDynamicSQL.Dispose()
             ' End check Port Dynamic 
 
             ' Start Check Port Static
-            Dim sqlConstringPortStaticSQL As SqlConnection = New SqlConnection(strConnectionString)
-            Dim sqlCommentPortStaticSQL As String = "DECLARE  @portNoStatic   NVARCHAR(10)" & vbCrLf
-            sqlCommentPortStaticSQL = sqlCommentPortStaticSQL & "EXEC   master.dbo.xp_instance_regread" & vbCrLf
-            sqlCommentPortStaticSQL = sqlCommentPortStaticSQL & "@rootkey = N'HKEY_LOCAL_MACHINE'," & vbCrLf
-            sqlCommentPortStaticSQL = sqlCommentPortStaticSQL & "@key = N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp\IpAll'," & vbCrLf
-            sqlCommentPortStaticSQL = sqlCommentPortStaticSQL & "@value_name = N'TcpPort'," & vbCrLf
-            sqlCommentPortStaticSQL = sqlCommentPortStaticSQL & "@value = @portNoStatic OUTPUT" & vbCrLf
-            sqlCommentPortStaticSQL = sqlCommentPortStaticSQL & "SELECT @portNoStatic AS StaticPort " & vbCrLf
-            Dim oCmdPortStaticSQL As New SqlCommand(sqlCommentPortStaticSQL, sqlConstringPortStaticSQL)
-            If sqlConstringPortStaticSQL.State = ConnectionState.Closed Then
-                sqlConstringPortStaticSQL.Open()
+            Dim sqlConnectionPortStaticSQL As SqlConnection = New SqlConnection(strConnectionString)
+            Dim strQueryPortStaticSQL As String = "DECLARE  @portNoStatic   NVARCHAR(10)" & vbCrLf
+            strQueryPortStaticSQL = strQueryPortStaticSQL & "EXEC   master.dbo.xp_instance_regread" & vbCrLf
+            strQueryPortStaticSQL = strQueryPortStaticSQL & "@rootkey = N'HKEY_LOCAL_MACHINE'," & vbCrLf
+            strQueryPortStaticSQL = strQueryPortStaticSQL & "@key = N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp\IpAll'," & vbCrLf
+            strQueryPortStaticSQL = strQueryPortStaticSQL & "@value_name = N'TcpPort'," & vbCrLf
+            strQueryPortStaticSQL = strQueryPortStaticSQL & "@value = @portNoStatic OUTPUT" & vbCrLf
+            strQueryPortStaticSQL = strQueryPortStaticSQL & "SELECT @portNoStatic AS StaticPort " & vbCrLf
+            Dim oCmdPortStaticSQL As New SqlCommand(strQueryPortStaticSQL, sqlConnectionPortStaticSQL)
+            If sqlConnectionPortStaticSQL.State = ConnectionState.Closed Then
+                sqlConnectionPortStaticSQL.Open()
             End If
             Dim sqlDataReaderPortStaticSQL As SqlDataReader
             sqlDataReaderPortStaticSQL = oCmdPortStaticSQL.ExecuteReader(CommandBehavior.CloseConnection)
@@ -561,7 +560,7 @@ Public Class frmSQLConfig
             Loop
             sqlDataReaderPortStaticSQL.Close()
             oCmdPortStaticSQL.Dispose()
-            sqlConstringPortStaticSQL.Dispose()
+            sqlConnectionPortStaticSQL.Dispose()
             ' End check Port Static
 
             ShowInfomation(strPortDynamicSQL & vbCrLf & strPortStaticSQL)
@@ -573,13 +572,13 @@ Public Class frmSQLConfig
     Private Sub chkServicesSQL_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkServicesSQL.CheckedChanged
         If Me.chkServicesSQL.Checked Then
             ' Any service whose name contains one of these three texts is listed.
-            txtSQLServiceName1 = "MSSQL$"
-            txtSQLServiceName2 = "MSSQLSERVER"
-            txtSQLServiceName3 = "SQLB"
+            strSQLServiceName1 = "MSSQL$"
+            strSQLServiceName2 = "MSSQLSERVER"
+            strSQLServiceName3 = "SQLB"
         Else
-            txtSQLServiceName1 = ""
-            txtSQLServiceName2 = ""
-            txtSQLServiceName3 = ""
+            strSQLServiceName1 = ""
+            strSQLServiceName2 = ""
+            strSQLServiceName3 = ""
         End If
         ServiceSQL()
     End Sub
@@ -593,38 +592,38 @@ Public Class frmSQLConfig
         End If
         Try
             LoadConnectionString()
-            Dim sqlConstring As SqlConnection = New SqlConnection(strConnectionString)
-            Dim sqlComment As String = "DECLARE @enableValue INT" & vbCrLf
-            sqlComment = sqlComment & "EXEC   master.dbo.xp_instance_regread" & vbCrLf
-            sqlComment = sqlComment & "@rootkey = N'HKEY_LOCAL_MACHINE'," & vbCrLf
-            sqlComment = sqlComment & "@key = N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp'," & vbCrLf
-            sqlComment = sqlComment & "@value_name = N'Enabled'," & vbCrLf
-            sqlComment = sqlComment & "@value = @enableValue OUTPUT" & vbCrLf
-            sqlComment = sqlComment & "SELECT @enableValue AS EnableValue01 " & vbCrLf
+            Dim sqlConnection As SqlConnection = New SqlConnection(strConnectionString)
+            Dim strQuery As String = "DECLARE @enableValue INT" & vbCrLf
+            strQuery = strQuery & "EXEC   master.dbo.xp_instance_regread" & vbCrLf
+            strQuery = strQuery & "@rootkey = N'HKEY_LOCAL_MACHINE'," & vbCrLf
+            strQuery = strQuery & "@key = N'Software\Microsoft\Microsoft SQL Server\MSSQLServer\SuperSocketNetLib\Tcp'," & vbCrLf
+            strQuery = strQuery & "@value_name = N'Enabled'," & vbCrLf
+            strQuery = strQuery & "@value = @enableValue OUTPUT" & vbCrLf
+            strQuery = strQuery & "SELECT @enableValue AS EnableValue01 " & vbCrLf
 
-            Dim oCmd As New SqlCommand(sqlComment, sqlConstring)
-            If sqlConstring.State = ConnectionState.Closed Then
-                sqlConstring.Open()
+            Dim oCmd As New SqlCommand(strQuery, sqlConnection)
+            If sqlConnection.State = ConnectionState.Closed Then
+                sqlConnection.Open()
             End If
 
             Dim sqlDataReader As SqlDataReader
             sqlDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
             Dim strTCPStatus As String = String.Empty
-            Dim strTCPNumber As String = String.Empty
+            Dim strTCPState As String = String.Empty
             Do While (sqlDataReader.Read)
                 ' A NULL EnableValue01, meaning the value could not be read, makes Convert.ToInt32
                 ' throw, and the Catch shows that message. Any value other than 1 is reported as
                 ' Disable.
                 If Convert.ToInt32(sqlDataReader.Item("EnableValue01")) = 1 Then
-                    strTCPNumber = "Enable"
+                    strTCPState = "Enable"
                 Else
-                    strTCPNumber = "Disable"
+                    strTCPState = "Disable"
                 End If
-                strTCPStatus = "- TCP SQL: " & strTCPNumber
+                strTCPStatus = "- TCP SQL: " & strTCPState
             Loop
             sqlDataReader.Close()
             oCmd.Dispose()
-            sqlConstring.Dispose()
+            sqlConnection.Dispose()
             ShowInfomation(strTCPStatus)
         Catch ex As Exception
             ShowExclamation(ex.Message)
@@ -640,25 +639,25 @@ Public Class frmSQLConfig
         End If
         Try
             LoadConnectionString()
-            Dim sqlConstring As SqlConnection = New SqlConnection(strConnectionString)
+            Dim sqlConnection As SqlConnection = New SqlConnection(strConnectionString)
             ' To return in numeric form
-            Dim sqlComment As String = "DECLARE @AuthenticationMode INT" & vbCrLf
-            sqlComment = sqlComment & "EXEC master.dbo.xp_instance_regread " & vbCrLf
-            sqlComment = sqlComment & "N'HKEY_LOCAL_MACHINE'," & vbCrLf
-            sqlComment = sqlComment & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer'," & vbCrLf
-            sqlComment = sqlComment & "N'LoginMode', @AuthenticationMode OUTPUT" & vbCrLf
+            Dim strQuery As String = "DECLARE @AuthenticationMode INT" & vbCrLf
+            strQuery = strQuery & "EXEC master.dbo.xp_instance_regread " & vbCrLf
+            strQuery = strQuery & "N'HKEY_LOCAL_MACHINE'," & vbCrLf
+            strQuery = strQuery & "N'Software\Microsoft\Microsoft SQL Server\MSSQLServer'," & vbCrLf
+            strQuery = strQuery & "N'LoginMode', @AuthenticationMode OUTPUT" & vbCrLf
             ' To Return in string form
-            sqlComment = sqlComment & "SELECT CASE @AuthenticationMode" & vbCrLf
+            strQuery = strQuery & "SELECT CASE @AuthenticationMode" & vbCrLf
             ' 1 maps to Windows only and 2 to mixed mode. Any other value, NULL included, reads as
             ' Unknown.
-            sqlComment = sqlComment & "WHEN 1 THEN 'Windows Authentication'" & vbCrLf
-            sqlComment = sqlComment & "WHEN 2 THEN 'Windows and SQL Server Authentication'" & vbCrLf
-            sqlComment = sqlComment & "ELSE 'Unknown'" & vbCrLf
-            sqlComment = sqlComment & "END as AuthenMode" & vbCrLf
+            strQuery = strQuery & "WHEN 1 THEN 'Windows Authentication'" & vbCrLf
+            strQuery = strQuery & "WHEN 2 THEN 'Windows and SQL Server Authentication'" & vbCrLf
+            strQuery = strQuery & "ELSE 'Unknown'" & vbCrLf
+            strQuery = strQuery & "END as AuthenMode" & vbCrLf
 
-            Dim oCmd As New SqlCommand(sqlComment, sqlConstring)
-            If sqlConstring.State = ConnectionState.Closed Then
-                sqlConstring.Open()
+            Dim oCmd As New SqlCommand(strQuery, sqlConnection)
+            If sqlConnection.State = ConnectionState.Closed Then
+                sqlConnection.Open()
             End If
 
             Dim sqlDataReader As SqlDataReader
@@ -669,7 +668,7 @@ Public Class frmSQLConfig
             Loop
             sqlDataReader.Close()
             oCmd.Dispose()
-            sqlConstring.Dispose()
+            sqlConnection.Dispose()
             ShowInfomation(strAuthenticationMode)
         Catch ex As Exception
             ShowExclamation(ex.Message)
